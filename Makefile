@@ -1,0 +1,20 @@
+# Builds the native stand-ins, then the .NET programs and tests; `make test` runs the tests.
+STUBS    = user32
+PROJECTS = 003_IxneTro/src/IxneTroCS.csproj tests/CsTests/CsTests.csproj
+TESTS    = tests/CsTests/bin/Debug/net48/CsTests.dll
+RUNNER   = $(HOME)/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+export MONO_IOMAP = all
+export LD_LIBRARY_PATH := $(CURDIR)/stubs/lib:$(LD_LIBRARY_PATH)
+
+all: $(STUBS:%=stubs/lib/lib%.so)
+	for p in $(PROJECTS); do dotnet build -nologo -v q $$p || exit 1; done
+
+stubs/lib/lib%.so: stubs/%/*.c
+	mkdir -p stubs/lib
+	$(CC) -shared -fPIC -O2 -Wall -o $@ $^ $(LIBS_$*)
+
+test: all
+	@for t in $(TESTS); do xvfb-run -a mono $(RUNNER) $$t -parallel none -noappdomain; done | tee test.log; \
+	awk '/Total:/ { gsub(",", ""); t += $$3; f += $$5 + $$7 } END { printf "%d passed, %d failed\n", t - f, f; exit (f > 0 || t == 0) }' test.log
+
+.PHONY: all test
