@@ -1,8 +1,10 @@
 # Builds the native stand-ins, then the .NET programs and tests; `make test` runs the tests.
-STUBS    = user32
+STUBS    = user32 netlib40
 PROJECTS = 003_IxneTro/src/IxneTroCS.csproj tests/CsTests/CsTests.csproj
 TESTS    = tests/CsTests/bin/Debug/net48/CsTests.dll
 RUNNER   = $(HOME)/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+LIBS_netlib40 = -lcurl
+LIBS_pdfxc    = -lhpdf -lm
 export MONO_IOMAP = all
 export LD_LIBRARY_PATH := $(CURDIR)/stubs/lib:$(LD_LIBRARY_PATH)
 

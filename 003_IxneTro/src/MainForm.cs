@@ -838,7 +838,7 @@ namespace IxneTro
 
 				for (int i = 0; i < lstHttpHeaders.Items.Count; ++i)
 				{
-					nErr = NetLib.NXC_xTP_SetFieldA(nHandle, lstHttpHeaders.Items[i].Text, lstHttpHeaders.Items[i].SubItems[1].Text);
+					nErr = NetLib.NXC_xTP_SetHeaderA(nHandle, lstHttpHeaders.Items[i].Text, lstHttpHeaders.Items[i].SubItems[1].Text);
 					if (0 != nErr)
 						break;
 				}
