@@ -1,7 +1,7 @@
 # Builds the native stand-ins, then the .NET programs and tests; `make test` runs the tests.
 STUBS    = user32 netlib40
-PROJECTS = 003_IxneTro/src/IxneTroCS.csproj tests/CsTests/CsTests.csproj
-TESTS    = tests/CsTests/bin/Debug/net48/CsTests.dll
+PROJECTS = 003_IxneTro/src/IxneTroCS.csproj 004_IxneTro/src/IxneTro.vbproj 002_NetMail/src/NetMail.vbproj tests/CsTests/CsTests.csproj tests/VbTests/VbTests.vbproj
+TESTS    = tests/CsTests/bin/Debug/net48/CsTests.dll tests/VbTests/bin/Debug/net48/VbTests.dll
 RUNNER   = $(HOME)/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 LIBS_netlib40 = -lcurl
 LIBS_pdfxc    = -lhpdf -lm
@@ -16,7 +16,8 @@ stubs/lib/lib%.so: stubs/%/*.c
 	$(CC) -shared -fPIC -O2 -Wall -o $@ $^ $(LIBS_$*)
 
 test: all
-	@for t in $(TESTS); do xvfb-run -a mono $(RUNNER) $$t -parallel none -noappdomain; done | tee test.log; \
-	awk '/Total:/ { gsub(",", ""); t += $$3; f += $$5 + $$7 } END { printf "%d passed, %d failed\n", t - f, f; exit (f > 0 || t == 0) }' test.log
+	@xvfb-run -a sh -c 'for t in $(TESTS); do mono $(RUNNER) $$t -parallel none -noappdomain; done' | tee test.log; \
+	awk -v runs=$(words $(TESTS)) '/Total:/ { gsub(",", ""); n++; t += $$3; f += $$5 + $$7 } \
+	  END { if (n < runs) f++; printf "%d passed, %d failed\n", t - f, f; exit (f > 0 || t == 0) }' test.log
 
 .PHONY: all test

@@ -121,14 +121,14 @@ Public Class MainForm
             ' The designer limits udPort to 1 through 65535, so this conversion always fits.
             ctxSMTPVar.nPort = Convert.ToInt32(udPort.Value)
             If chkReqAuth.Checked Then
-                ctxSMTPVar.nFlags = ctxSMTPVar.nFlags Or NetLib.NXC_SMTPFlags.SMTPF_ReqAuthentication
+                ctxSMTPVar.nFlags = ctxSMTPVar.nFlags Or NetLib.NXC_MailFlags.Flags_NeedAuth
                 ' copy account and password
                 String2BytesA(ctxSMTPVar.szUser, txtAccountName.Text)
                 String2BytesA(ctxSMTPVar.szPassword, txtPassword.Text)
             End If
             ' Read even when authentication is off, because a disabled checkbox keeps its Checked
             ' value.
-            If chkLogonSecure.Checked Then ctxSMTPVar.nFlags = ctxSMTPVar.nFlags Or NetLib.NXC_SMTPFlags.SMTPF_PasswEncr
+            If chkLogonSecure.Checked Then ctxSMTPVar.nFlags = ctxSMTPVar.nFlags Or NetLib.NXC_MailFlags.Flags_NeedTLS
         End If
 
         ' - create mail context with assigned type
@@ -169,7 +169,7 @@ Public Class MainForm
         If m_nTypeEmail = NetLib.NXC_MailType.MailType_Client Then
             If chkShowClientDlg.Checked Then
                 ' Only client mode uses send caps; SMTP sends with 0.
-                nMailCaps = nMailCaps Or NetLib.NXC_SendCaps.SNDC_ShowAppWarning
+                nMailCaps = nMailCaps Or NetLib.NXC_MailSendFlags.SFlag_MAPI_SendDialog
             End If
         End If
 

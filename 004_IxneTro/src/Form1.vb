@@ -243,7 +243,7 @@ Public Class Form1
 
 				' set additional http headers
 				For i = 0 To Me.lstHttpHeaders.Items.Count - 1
-					nRet = NetLib.NXC_xTP_SetFieldA(pSession, Me.lstHttpHeaders.Items(i).Text, Me.lstHttpHeaders.Items(i).SubItems(1).Text)
+					nRet = NetLib.NXC_xTP_SetHeaderA(pSession, Me.lstHttpHeaders.Items(i).Text, Me.lstHttpHeaders.Items(i).SubItems(1).Text)
 					If nRet <> 0 Then Exit Do
 				Next i
 

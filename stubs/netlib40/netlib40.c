@@ -315,10 +315,11 @@ int NXC_Mail_AddAttachmentA(int mail, const char *file, const char *alias, const
 		free(path);
 		return ret;
 	}
-	n = strlen(path) + strlen(alias ? alias : "") + strlen(mime ? mime : "") + 3;
+	if (!alias || !*alias) alias = base_name(path);
+	if (!mime || !*mime) mime = "application/octet-stream";
+	n = strlen(path) + strlen(alias) + strlen(mime) + 3;
 	entry = malloc(n);
-	snprintf(entry, n, "%s\n%s\n%s", path, alias && *alias ? alias : base_name(path),
-		mime && *mime ? mime : "application/octet-stream");
+	snprintf(entry, n, "%s\n%s\n%s", path, alias, mime);
 	m->attach = curl_slist_append(m->attach, entry);
 	free(entry);
 	free(path);

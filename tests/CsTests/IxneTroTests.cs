@@ -38,13 +38,13 @@ namespace Tests
 					Ui.Click(dlg, "btnOK");
 				});
 				ListView headers = Ui.Get<ListView>(form, "lstHttpHeaders");
-				Assert.Equal(1, headers.Items.Count);
+				Assert.Single(headers.Items);
 				Assert.Equal("X-Token", headers.Items[0].Text);
 				Assert.Equal("42", headers.Items[0].SubItems[1].Text);
 
 				headers.Items[0].Selected = true;
 				Ui.Click(form, "btnHeaderRemove");
-				Assert.Equal(0, headers.Items.Count);
+				Assert.Empty(headers.Items);
 			}
 		}
 	

@@ -5,15 +5,20 @@ using System.Windows.Forms;
 namespace Tests
 {
 	/// <summary>Reaches a form's own controls and answers the modal dialogs it opens.</summary>
-	static class Ui
+	public static class Ui
 	{
 		public static T Get<T>(object form, string name)
 		{
 			for (Type t = form.GetType(); t != null; t = t.BaseType)
 			{
-				FieldInfo f = t.GetField(name, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.IgnoreCase);
+				const BindingFlags all = BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.IgnoreCase | BindingFlags.DeclaredOnly;
+				FieldInfo f = t.GetField(name, all);
 				if (f != null)
 					return (T)f.GetValue(form);
+				// Visual Basic keeps a WithEvents control in a property of that name.
+				PropertyInfo p = t.GetProperty(name, all);
+				if (p != null)
+					return (T)p.GetValue(form, null);
 			}
 			throw new MissingFieldException(form.GetType().Name, name);
 		}
