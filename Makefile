@@ -1,10 +1,11 @@
 # Builds the native stand-ins, then the .NET programs and tests; `make test` runs the tests.
-STUBS    = user32 netlib40 pdfxc
-PROJECTS = 001_PDFXC/example/Example.csproj 003_IxneTro/src/IxneTroCS.csproj 004_IxneTro/src/IxneTro.vbproj 002_NetMail/src/NetMail.vbproj tests/CsTests/CsTests.csproj tests/VbTests/VbTests.vbproj
+STUBS    = user32 netlib40 pdfxc shell32 xcpro40
+PROJECTS = 001_PDFXC/example/Example.csproj 006_XcPro40Demo/src/XcPro40Demo.vbproj 003_IxneTro/src/IxneTroCS.csproj 004_IxneTro/src/IxneTro.vbproj 002_NetMail/src/NetMail.vbproj tests/CsTests/CsTests.csproj tests/VbTests/VbTests.vbproj
 TESTS    = tests/CsTests/bin/Debug/net48/CsTests.dll tests/VbTests/bin/Debug/net48/VbTests.dll
 RUNNER   = $(HOME)/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 LIBS_netlib40 = -lcurl
 LIBS_pdfxc    = -lhpdf -lm
+LIBS_xcpro40  = -lqpdf
 export MONO_IOMAP = all
 export LD_LIBRARY_PATH := $(CURDIR)/stubs/lib:$(LD_LIBRARY_PATH)
 
@@ -14,6 +15,10 @@ all: $(STUBS:%=stubs/lib/lib%.so)
 stubs/lib/lib%.so: stubs/%/*.c
 	mkdir -p stubs/lib
 	$(CC) -shared -fPIC -O2 -Wall -o $@ $^ $(LIBS_$*)
+
+stubs/lib/lib%.so: stubs/%/*.cpp
+	mkdir -p stubs/lib
+	$(CXX) -std=c++17 -shared -fPIC -O2 -Wall -fvisibility=hidden -o $@ $^ $(LIBS_$*)
 
 test: all
 	@xvfb-run -a sh -c 'for t in $(TESTS); do mono $(RUNNER) $$t -parallel none -noappdomain; done' | tee test.log; \

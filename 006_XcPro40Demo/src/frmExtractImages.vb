@@ -143,7 +143,7 @@ Public Class frmExtractImages
     End Function
 
     Private Sub btnOutputPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOutputPDF.Click
-        Dim sbPath As New System.Text.StringBuilder
+        Dim sbPath As New System.Text.StringBuilder(260)
         Dim str As String
 
         Dim info As New BROWSEINFO

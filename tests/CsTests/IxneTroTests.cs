@@ -31,7 +31,7 @@ namespace Tests
 			using (MainForm form = new MainForm())
 			{
 				form.Show();
-				Ui.AnswerDialog<AddItemDlg>(() => Ui.Click(form, "btnHeaderAdd"), dlg =>
+				Ui.Answer(() => Ui.Click(form, "btnHeaderAdd"), dlg =>
 				{
 					Ui.Get<TextBox>(dlg, "txtName").Text = "X-Token";
 					Ui.Get<TextBox>(dlg, "txtValue").Text = "42";

@@ -1,4 +1,3 @@
-using System.Diagnostics;
 using System.IO;
 using PDFXC;
 using Xunit;
@@ -7,25 +6,6 @@ namespace Tests
 {
 	public class PdfxcTests
 	{
-		public static string Run(string tool, string args, string input = null)
-		{
-			ProcessStartInfo psi = new ProcessStartInfo(tool, args);
-			psi.UseShellExecute = false;
-			psi.RedirectStandardOutput = true;
-			psi.RedirectStandardInput = input != null;
-			using (Process p = Process.Start(psi))
-			{
-				if (input != null)
-				{
-					p.StandardInput.Write(input);
-					p.StandardInput.Close();
-				}
-				string output = p.StandardOutput.ReadToEnd();
-				p.WaitForExit();
-				return output;
-			}
-		}
-
 		/// <summary>Writes one example into a new document, as the example program does.</summary>
 		static string Write(System.Func<int, int> example)
 		{
@@ -35,14 +15,14 @@ namespace Tests
 			Assert.Equal(0, example(pdf));
 			Assert.Equal(0, PDFXC_Funcs.PXC_WriteDocumentA(pdf, file));
 			PDFXC_Funcs.PXC_ReleaseDocument(pdf);
-			Assert.Contains("No syntax or stream encoding errors", Run("qpdf", "--check " + file));
+			Assert.Contains("No syntax or stream encoding errors", Pdfs.Run("qpdf", "--check " + file));
 			return file;
 		}
 
 		[Fact]
 		public void CurvesPageHasItsSixCaptionedFigures()
 		{
-			string text = Run("pdftotext", Write(ex_curves.Ex_Curves) + " -");
+			string text = Pdfs.Run("pdftotext", Write(ex_curves.Ex_Curves) + " -");
 			foreach (string caption in new[] { "CURVES & POLYGONES", "FAST-BEZIER \"CIRCLE\"", "CHINA MONAD", "POLYGON",
 				"LISSAJOUS FIGURE", "RECTANGLE", "ROUND RECTANGLE" })
 				Assert.Contains(caption + "\n", text);
@@ -51,9 +31,9 @@ namespace Tests
 		[Fact]
 		public void OutlinesOpenWithTheBookmarkTree()
 		{
-			string json = Run("qpdf", "--json " + Write(ex_outlines.Ex_Outlines));
+			string json = Pdfs.Run("qpdf", "--json " + Write(ex_outlines.Ex_Outlines));
 			Assert.Contains("\"/PageMode\": \"/UseOutlines\"", json);
-			string tree = Run("python3", "-c \"import json,sys\n" +
+			string tree = Pdfs.Run("python3", "-c \"import json,sys\n" +
 				"def w(o): return ','.join(e['title'] + ('(' + w(e['kids']) + ')' if e['kids'] else '') for e in o)\n" +
 				"print(w(json.load(sys.stdin)['outlines']))\"", json);
 			Assert.Equal("Root Element(Std. Element(Bold,Italic,Bold-Italic),Colored Element(Bold,Italic,Bold-Italic))\n", tree);
