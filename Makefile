@@ -5,16 +5,20 @@ TESTS    = tests/CsTests/bin/Debug/net48/CsTests.dll tests/VbTests/bin/Debug/net
 RUNNER   = $(HOME)/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 LIBS_netlib40 = -lcurl
 LIBS_pdfxc    = -lhpdf -lm
-LIBS_xcpro40  = -lqpdf
+LIBS_xcpro40  = -lqpdf $(shell pkg-config --cflags --libs poppler-cpp Magick++)
 export MONO_IOMAP = all
 export LD_LIBRARY_PATH := $(CURDIR)/stubs/lib:$(LD_LIBRARY_PATH)
 
-all: $(STUBS:%=stubs/lib/lib%.so)
+all: $(STUBS:%=stubs/lib/lib%.so) stubs/lib/libixclib30.so
 	for p in $(PROJECTS); do dotnet build -nologo -v q $$p || exit 1; done
 
 stubs/lib/lib%.so: stubs/%/*.c
 	mkdir -p stubs/lib
 	$(CC) -shared -fPIC -O2 -Wall -o $@ $^ $(LIBS_$*)
+
+# ixclib30 is the same library as xcpro40, loaded once: its image pages are xcpro40's.
+stubs/lib/libixclib30.so: stubs/lib/libxcpro40.so
+	ln -sf libxcpro40.so $@
 
 stubs/lib/lib%.so: stubs/%/*.cpp
 	mkdir -p stubs/lib

@@ -1,14 +1,22 @@
 /* Stand-in for the xcpro40 PDF library, written from the declarations in
    006_XcPro40Demo/src/XCPro40_Defs.vb (and 007's XCPro_Defs.cs). It hands the work on to qpdf:
    reading and writing documents, copying and removing pages, page boxes and rotation, document
-   info, the PDF version and the optimisations. Handles are small integers; failures return a
-   negative code that PXCp_Err_FormatErrorCode describes. */
+   info, the PDF version, the optimisations, bookmarks and watermarks; ImageMagick saves the
+   images of a page and draws image watermarks; poppler extracts the text. The same library,
+   loaded as ixclib30, serves the IMG_* calls of the second image engine on the pages it hands
+   out. Handles are small integers; failures return a negative code that
+   PXCp_Err_FormatErrorCode describes. */
 #define POINTERHOLDER_TRANSITION 4
 #include <qpdf/QPDF.hh>
 #include <qpdf/QPDFWriter.hh>
 #include <qpdf/QPDFPageDocumentHelper.hh>
 #include <qpdf/QPDFPageObjectHelper.hh>
 #include <qpdf/QUtil.hh>
+#include <poppler-document.h>
+#include <poppler-page.h>
+#include <Magick++.h>
+#include <cmath>
+#include <unistd.h>
 #include <cstdio>
 #include <cstring>
 #include <map>
@@ -21,7 +29,7 @@
 enum {
 	ERR_HANDLE = (int)0x82000001, ERR_ARG = (int)0x82000002, ERR_PAGE = (int)0x82000003,
 	ERR_READ = (int)0x82000004, ERR_WRITE = (int)0x82000005, ERR_PDF = (int)0x82000006,
-	ERR_NO_BOX = (int)0x820F2716
+	ERR_NO_ITEM = (int)0x82000007, ERR_IMAGE = (int)0x82000008, ERR_NO_BOX = (int)0x820F2716
 };
 
 namespace {
@@ -31,7 +39,14 @@ struct Doc {
 	std::vector<std::shared_ptr<QPDF>> sources;	// documents whose pages were copied in
 	std::string version;	// forced on write when set
 	bool compress = false;
+	std::vector<QPDFObjectHandle> objects;	// bookmarks and images handed out, by handle - 1
+	std::u16string url;	// the last URL a bookmark reported
 };
+
+/* Images handed to the second engine: pages, and documents made of pages. */
+std::map<int, Magick::Image> &img_pages = *new std::map<int, Magick::Image>;
+std::map<int, std::vector<int>> &img_docs = *new std::map<int, std::vector<int>>;
+int next_image = 1;
 
 /* Never destroyed: qpdf may be torn down first when the process exits. */
 std::map<int, Doc> &docs = *new std::map<int, Doc>;
@@ -336,9 +351,520 @@ EXPORT int PXCp_Err_FormatErrorCode(int code, char *buf, int maxlen)
 	case ERR_WRITE: text = "Cannot write the file"; break;
 	case ERR_PDF: text = "Not a valid PDF file"; break;
 	case ERR_NO_BOX: text = "The page has no such box"; break;
+	case ERR_NO_ITEM: text = "No such item"; break;
+	case ERR_IMAGE: text = "Cannot convert the image"; break;
 	default: text = "Unknown error " + std::to_string(code);
 	}
 	if (code == last_code && !last_detail.empty()) text += ": " + last_detail;
 	if (buf && maxlen > 0) snprintf(buf, maxlen, "%s", text.c_str());
 	return (int)text.size() + 1;
+}
+
+/* ---- bookmarks ---- */
+
+namespace {
+
+int handle_of(Doc *d, QPDFObjectHandle o)
+{
+	for (size_t i = 0; i < d->objects.size(); i++)
+		if (d->objects[i].isSameObjectAs(o)) return (int)i + 1;
+	d->objects.push_back(o);
+	return (int)d->objects.size();
+}
+
+QPDFObjectHandle object_of(Doc *d, int h)
+{
+	return h > 0 && h <= (int)d->objects.size() ? d->objects[h - 1] : QPDFObjectHandle::newNull();
+}
+
+/* Sets /Count on each item below node from what is open; returns the visible descendants. */
+int recount(QPDFObjectHandle node)
+{
+	int visible = 0;
+	for (QPDFObjectHandle c = node.getKey("/First"); c.isDictionary(); c = c.getKey("/Next")) {
+		bool open = !c.getKey("/Count").isInteger() || c.getKey("/Count").getIntValue() >= 0;
+		int n = recount(c);
+		if (n) c.replaceKey("/Count", QPDFObjectHandle::newInteger(open ? n : -n));
+		else c.removeKey("/Count");
+		visible += 1 + (open ? n : 0);
+	}
+	return visible;
+}
+
+void update_counts(Doc *d)
+{
+	QPDFObjectHandle root = d->pdf->getRoot().getKey("/Outlines");
+	if (root.isDictionary()) root.replaceKey("/Count", QPDFObjectHandle::newInteger(recount(root)));
+}
+
+int page_index(Doc *d, QPDFObjectHandle page)
+{
+	auto all = pages(d);
+	for (size_t i = 0; i < all.size(); i++)
+		if (all[i].getObjectHandle().isSameObjectAs(page)) return (int)i;
+	return -1;
+}
+
+}	// namespace
+
+struct BMDestination { int DestType, Mask, PageNumber; double Left, Top, Right, Bottom, Zoom; char16_t *URL; int LengthOfURL; };
+struct BMInfo { int cbSize, Mask; char16_t *TitleW; int LengthOfTitle, bOpen, Style, Color; BMDestination Destination; };
+
+EXPORT int PXCp_GetRootBMItem(int pdf, int *item)
+{
+	DOC_OR_FAIL;
+	if (!item) return fail(ERR_ARG);
+	return guard(ERR_PDF, [&] {
+		QPDFObjectHandle root = d->pdf->getRoot().getKey("/Outlines");
+		if (!root.isDictionary()) {
+			root = d->pdf->makeIndirectObject(QPDFObjectHandle::parse("<< /Type /Outlines /Count 0 >>"));
+			d->pdf->getRoot().replaceKey("/Outlines", root);
+		}
+		*item = handle_of(d, root);
+		return 0;
+	});
+}
+
+/* pos: 4 the first child, 2 the next sibling. */
+EXPORT int PXCp_BMGetItem(int pdf, int item, int pos, int *result)
+{
+	DOC_OR_FAIL;
+	QPDFObjectHandle o = object_of(d, item);
+	if (!o.isDictionary() || !result) return fail(ERR_HANDLE);
+	QPDFObjectHandle r = o.getKey(pos == 4 ? "/First" : pos == 2 ? "/Next" : "/None");
+	if (!r.isDictionary()) return ERR_NO_ITEM;
+	*result = handle_of(d, r);
+	return 0;
+}
+
+EXPORT int PXCp_BMGetItemInfo(int pdf, int item, BMInfo *info)
+{
+	DOC_OR_FAIL;
+	QPDFObjectHandle o = object_of(d, item);
+	if (!o.isDictionary() || !info) return fail(ERR_HANDLE);
+	return guard(ERR_PDF, [&] {
+		std::u16string title = o.getKey("/Title").isString() ? utf16(o.getKey("/Title").getUTF8Value()) : u"";
+		if (info->TitleW && info->LengthOfTitle > 0) {
+			size_t n = std::min<size_t>(info->LengthOfTitle, title.size());
+			memcpy(info->TitleW, title.data(), n * sizeof(char16_t));
+			info->TitleW[n] = 0;
+		}
+		info->LengthOfTitle = (int)title.size();
+		info->bOpen = !o.getKey("/Count").isInteger() || o.getKey("/Count").getIntValue() >= 0;
+		info->Style = o.getKey("/F").isInteger() ? o.getKey("/F").getIntValueAsInt() & 3 : 0;
+		info->Color = 0;
+		QPDFObjectHandle c = o.getKey("/C");
+		if (c.isArray() && c.getArrayNItems() == 3)
+			for (int i = 0; i < 3; i++) info->Color |= (int)std::lround(c.getArrayItem(i).getNumericValue() * 255) << (8 * i);
+		BMDestination &dst = info->Destination;
+		dst.DestType = 0;
+		dst.PageNumber = -1;
+		dst.Left = dst.Top = dst.Right = dst.Bottom = dst.Zoom = 0;
+		dst.URL = nullptr;
+		dst.LengthOfURL = 0;
+		QPDFObjectHandle a = o.getKey("/A"), dest = o.getKey("/Dest");
+		if (a.isDictionary() && a.getKey("/S").isNameAndEquals("/URI")) {
+			d->url = utf16(a.getKey("/URI").getUTF8Value());
+			dst.DestType = 1;
+			dst.URL = &d->url[0];
+			dst.LengthOfURL = (int)d->url.size();
+		} else {
+			if (a.isDictionary() && a.getKey("/S").isNameAndEquals("/GoTo")) dest = a.getKey("/D");
+			if (dest.isArray() && dest.getArrayNItems() > 1) {
+				dst.PageNumber = page_index(d, dest.getArrayItem(0));
+				double v[4] = { 0, 0, 0, 0 };
+				for (int i = 0; i < 4 && i + 2 < dest.getArrayNItems(); i++)
+					if (dest.getArrayItem(i + 2).isNumber()) v[i] = dest.getArrayItem(i + 2).getNumericValue();
+				if (dest.getArrayItem(1).isNameAndEquals("/FitR")) {
+					dst.Left = v[0]; dst.Bottom = v[1]; dst.Right = v[2]; dst.Top = v[3];
+				} else if (dest.getArrayItem(1).isNameAndEquals("/XYZ")) {
+					dst.Left = v[0]; dst.Top = v[1]; dst.Zoom = v[2];
+				}
+			}
+		}
+		return 0;
+	});
+}
+
+EXPORT int PXCp_BMSetItemInfo(int pdf, int item, const BMInfo *info)
+{
+	DOC_OR_FAIL;
+	QPDFObjectHandle o = object_of(d, item);
+	if (!o.isDictionary() || !info) return fail(ERR_HANDLE);
+	return guard(ERR_PDF, [&] {
+		std::u16string title(info->TitleW ? info->TitleW : u"", info->TitleW ? info->LengthOfTitle : 0);
+		o.replaceKey("/Title", QPDFObjectHandle::newUnicodeString(utf8(title.c_str())));
+		o.replaceKey("/F", QPDFObjectHandle::newInteger(info->Style & 3));
+		o.replaceKey("/C", QPDFObjectHandle::parse("[" + std::to_string((info->Color & 255) / 255.0) + " " +
+			std::to_string((info->Color >> 8 & 255) / 255.0) + " " + std::to_string((info->Color >> 16 & 255) / 255.0) + "]"));
+		o.replaceKey("/Count", QPDFObjectHandle::newInteger(info->bOpen ? 0 : -1));
+		o.removeKey("/A");
+		o.removeKey("/Dest");
+		const BMDestination &dst = info->Destination;
+		if (dst.DestType == 1) {
+			std::u16string url(dst.URL ? dst.URL : u"", dst.URL ? dst.LengthOfURL : 0);
+			QPDFObjectHandle a = QPDFObjectHandle::parse("<< /S /URI >>");
+			a.replaceKey("/URI", QPDFObjectHandle::newString(utf8(url.c_str())));
+			o.replaceKey("/A", a);
+		} else {
+			auto all = pages(d);
+			if (dst.PageNumber < 0 || dst.PageNumber >= (int)all.size()) return fail(ERR_PAGE, std::to_string(dst.PageNumber + 1));
+			QPDFObjectHandle dest = QPDFObjectHandle::newArray();
+			dest.appendItem(all[dst.PageNumber].getObjectHandle());
+			dest.appendItem(QPDFObjectHandle::newName("/XYZ"));
+			dest.appendItem(QPDFObjectHandle::newReal(dst.Left, 2));
+			dest.appendItem(QPDFObjectHandle::newReal(dst.Top, 2));
+			dest.appendItem(QPDFObjectHandle::newReal(dst.Zoom, 2));
+			o.replaceKey("/Dest", dest);
+		}
+		update_counts(d);
+		return 0;
+	});
+}
+
+/* pos 6 inserts the new item as the last child of item. */
+EXPORT int PXCp_BMInsertItem(int pdf, int item, int pos, int *newItem, const BMInfo *info)
+{
+	DOC_OR_FAIL;
+	QPDFObjectHandle parent = object_of(d, item);
+	if (!parent.isDictionary() || !newItem) return fail(ERR_HANDLE);
+	if (pos != 6) return fail(ERR_ARG, std::to_string(pos));
+	int ret = guard(ERR_PDF, [&] {
+		QPDFObjectHandle n = d->pdf->makeIndirectObject(QPDFObjectHandle::newDictionary());
+		n.replaceKey("/Parent", parent);
+		QPDFObjectHandle last = parent.getKey("/Last");
+		if (last.isDictionary()) {
+			last.replaceKey("/Next", n);
+			n.replaceKey("/Prev", last);
+		} else
+			parent.replaceKey("/First", n);
+		parent.replaceKey("/Last", n);
+		*newItem = handle_of(d, n);
+		return 0;
+	});
+	return ret ? ret : PXCp_BMSetItemInfo(pdf, *newItem, info);
+}
+
+EXPORT int PXCp_BMDeleteItem(int pdf, int item)
+{
+	DOC_OR_FAIL;
+	QPDFObjectHandle o = object_of(d, item), parent = o.getKey("/Parent");
+	if (!o.isDictionary() || !parent.isDictionary()) return fail(ERR_HANDLE);
+	return guard(ERR_PDF, [&] {
+		QPDFObjectHandle prev = o.getKey("/Prev"), next = o.getKey("/Next");
+		if (prev.isDictionary()) {
+			if (next.isDictionary()) prev.replaceKey("/Next", next); else prev.removeKey("/Next");
+		} else if (next.isDictionary())
+			parent.replaceKey("/First", next);
+		else
+			parent.removeKey("/First");
+		if (next.isDictionary()) {
+			if (prev.isDictionary()) next.replaceKey("/Prev", prev); else next.removeKey("/Prev");
+		} else if (prev.isDictionary())
+			parent.replaceKey("/Last", prev);
+		else
+			parent.removeKey("/Last");
+		update_counts(d);
+		return 0;
+	});
+}
+
+/* ---- images ---- */
+
+namespace {
+
+QPDFObjectHandle image_at(Doc *d, int page, int index)
+{
+	int i = 0;
+	for (auto &kv : pages(d)[page].getImages())
+		if (i++ == index) return kv.second;
+	return QPDFObjectHandle::newNull();
+}
+
+/* Decodes an image XObject into ImageMagick's form. */
+Magick::Image decode(QPDFObjectHandle img)
+{
+	QPDFObjectHandle dict = img.getDict();
+	int w = dict.getKey("/Width").getIntValueAsInt(), h = dict.getKey("/Height").getIntValueAsInt();
+	int bpc = dict.getKey("/BitsPerComponent").isInteger() ? dict.getKey("/BitsPerComponent").getIntValueAsInt() : 1;
+	std::shared_ptr<Buffer> data = img.getStreamData(qpdf_dl_all);
+	QPDFObjectHandle cs = dict.getKey("/ColorSpace");
+	if (cs.isArray() && cs.getArrayItem(0).isNameAndEquals("/ICCBased"))
+		cs = QPDFObjectHandle::newName(cs.getArrayItem(1).getDict().getKey("/N").getIntValue() == 1 ? "/DeviceGray" : "/DeviceRGB");
+	bool gray = cs.isNameAndEquals("/DeviceGray") || (dict.getKey("/ImageMask").isBool() && dict.getKey("/ImageMask").getBoolValue());
+	const unsigned char *p = data->getBuffer();
+	std::vector<unsigned char> px((size_t)w * h * 3);
+	size_t row = ((size_t)w * (gray ? 1 : 3) * bpc + 7) / 8;
+	if (data->getSize() < row * h) throw std::runtime_error("short image data");
+	for (int y = 0; y < h; y++)
+		for (int x = 0; x < w; x++)
+			for (int c = 0; c < 3; c++) {
+				size_t bit = (size_t)(x * (gray ? 1 : 3) + (gray ? 0 : c)) * bpc;
+				unsigned v = 0;
+				for (int b = 0; b < bpc; b++) v = v << 1 | ((p[y * row + (bit + b) / 8] >> (7 - (bit + b) % 8)) & 1);
+				px[((size_t)y * w + x) * 3 + c] = (unsigned char)(v * 255 / ((1u << bpc) - 1));
+			}
+	return Magick::Image(w, h, "RGB", Magick::CharPixel, px.data());
+}
+
+/* The ImageMagick format for a four-character format code. */
+std::string format_of(int id)
+{
+	static const std::map<int, std::string> formats = {
+		{ 0x424D5020, "BMP" }, { 0x504E4720, "PNG" }, { 0x47494620, "GIF" }, { 0x50474D20, "PGM" },
+		{ 0x50424D20, "PBM" }, { 0x50504D20, "PPM" }, { 0x4A50324B, "JP2" }, { 0x4A504547, "JPEG" },
+		{ 0x4A4E4720, "JNG" }, { 0x54474120, "TGA" }, { 0x54494646, "TIFF" }, { 0x57424D50, "WBMP" },
+		{ 0x50435820, "PCX" }, { 0x44435820, "DCX" } };
+	auto it = formats.find(id);
+	return it == formats.end() ? "" : it->second;
+}
+
+/* Writes the images as one file, after the pages already in it when append is set. */
+int save_images(std::vector<Magick::Image> images, const std::string &path, const std::string &format, bool append)
+{
+	if (format.empty()) return fail(ERR_ARG, "unknown format");
+	try {
+		if (append && access(path.c_str(), R_OK) == 0) {
+			std::vector<Magick::Image> old;
+			Magick::readImages(&old, path);
+			images.insert(images.begin(), old.begin(), old.end());
+		}
+		for (auto &i : images) i.magick(format);
+		Magick::writeImages(images.begin(), images.end(), format + ":" + path, true);
+		return 0;
+	} catch (std::exception &e) {
+		return fail(ERR_IMAGE, e.what());
+	}
+}
+
+}	// namespace
+
+struct Matrix { double a, b, c, d, e, f; };
+struct SaveImageOptions { int fmtID, imgType, bConvertToGray, bDither, bWriteAlpha, xDPI, yDPI, CompressionMethod, CompressionLevel, bAppendToExisting; };
+
+EXPORT int PXCp_ImageGetCountOnPage(int pdf, int page, int *count)
+{
+	DOC_OR_FAIL;
+	PAGE_OR_FAIL(page);
+	if (!count) return fail(ERR_ARG);
+	return guard(ERR_PDF, [&] { *count = (int)pages(d)[page].getImages().size(); return 0; });
+}
+
+EXPORT int PXCp_ImageGetFromPage(int pdf, int page, int index, int *image, Matrix *m)
+{
+	DOC_OR_FAIL;
+	PAGE_OR_FAIL(page);
+	if (!image) return fail(ERR_ARG);
+	return guard(ERR_PDF, [&] {
+		QPDFObjectHandle img = image_at(d, page, index);
+		if (!img.isStream()) return fail(ERR_NO_ITEM, std::to_string(index));
+		*image = handle_of(d, img);
+		if (m) *m = { img.getDict().getKey("/Width").getNumericValue(), 0, 0, img.getDict().getKey("/Height").getNumericValue(), 0, 0 };
+		return 0;
+	});
+}
+
+EXPORT int PXCp_SaveDocImageIntoFileW(int pdf, int image, const char16_t *name, const SaveImageOptions *o)
+{
+	DOC_OR_FAIL;
+	QPDFObjectHandle img = object_of(d, image);
+	if (!img.isStream() || !o) return fail(ERR_HANDLE);
+	std::vector<Magick::Image> one;
+	int ret = guard(ERR_IMAGE, [&] { one.push_back(decode(img)); return 0; });
+	if (ret) return ret;
+	Magick::Image &i = one[0];
+	i.density(Magick::Geometry(o->xDPI, o->yDPI));
+	if (o->imgType == 1) i.type(Magick::BilevelType);
+	else if (o->imgType == 17 || o->bConvertToGray) i.type(Magick::GrayscaleType);
+	else if (o->imgType == 9) i.type(Magick::PaletteType);
+	return save_images(one, utf8(name), format_of(o->fmtID), o->bAppendToExisting != 0);
+}
+
+EXPORT int PXCp_GetDocImageAsXCPage(int pdf, int image, int *page)
+{
+	DOC_OR_FAIL;
+	QPDFObjectHandle img = object_of(d, image);
+	if (!img.isStream() || !page) return fail(ERR_HANDLE);
+	return guard(ERR_IMAGE, [&] {
+		img_pages.emplace(next_image, decode(img));
+		*page = next_image++;
+		return 0;
+	});
+}
+
+EXPORT int IMG_ImageCreateEmpty(int *img)
+{
+	if (!img) return fail(ERR_ARG);
+	img_docs[next_image];
+	*img = next_image++;
+	return 0;
+}
+
+EXPORT int IMG_PageSetFormatLongParameter(int page, int id, int value)
+{
+	auto it = img_pages.find(page);
+	if (it == img_pages.end()) return fail(ERR_HANDLE);
+	if (id == 0x464D5420) it->second.attribute("xc:format", format_of(value));
+	else if (id == 0x44504958 || id == 0x44504959) {
+		Magick::Geometry dpi = it->second.density();
+		it->second.density(Magick::Geometry(id == 0x44504958 ? value : dpi.width(), id == 0x44504959 ? value : dpi.height()));
+	}
+	return 0;
+}
+
+/* index -1 appends the page. */
+EXPORT int IMG_ImageInsertPage(int img, int index, int page)
+{
+	auto it = img_docs.find(img);
+	if (it == img_docs.end() || !img_pages.count(page)) return fail(ERR_HANDLE);
+	if (index < 0 || index > (int)it->second.size()) index = (int)it->second.size();
+	it->second.insert(it->second.begin() + index, page);
+	return 0;
+}
+
+EXPORT int IMG_ImageSaveToFileA(int img, const char *name, int action)
+{
+	auto it = img_docs.find(img);
+	if (it == img_docs.end() || it->second.empty()) return fail(ERR_HANDLE);
+	std::vector<Magick::Image> list;
+	for (int p : it->second) list.push_back(img_pages.at(p));
+	std::string path(name ? name : "");
+	for (auto &ch : path) if (ch == '\\') ch = '/';
+	if (action == 1 && access(path.c_str(), F_OK) == 0) return 0;	/* skip an existing file */
+	return save_images(list, path, list[0].attribute("xc:format"), false);
+}
+
+EXPORT int IMG_ImageDestroy(int img)
+{
+	auto it = img_docs.find(img);
+	if (it == img_docs.end()) return fail(ERR_HANDLE);
+	for (int p : it->second) img_pages.erase(p);
+	img_docs.erase(it);
+	return 0;
+}
+
+/* ---- watermarks ---- */
+
+struct Watermark {
+	int m_Size, m_Type, m_Angle, m_PlaceType, m_PlaceOrder, m_Opacity;
+	char16_t m_FontName[64];
+	int m_FontSize, m_Mode, m_LineWidth, m_FColor;
+	char16_t m_FileName[260];
+	int m_ImagePageNumber, m_Width, m_Height, m_TransColor, m_bKeepAspect;
+	char16_t m_Text[256];
+};
+
+namespace {
+
+std::string fixed(const char16_t *s, size_t n)
+{
+	std::u16string w;
+	for (size_t i = 0; i < n && s[i]; i++) w += s[i];
+	return utf8(w.c_str());
+}
+
+/* The standard font for a font name such as "Courier New Bold" or "TIMES_BOLDITALIC". */
+std::string base_font(std::string name)
+{
+	for (auto &c : name) c = (char)toupper((unsigned char)c);
+	bool bold = name.find("BOLD") != std::string::npos;
+	bool italic = name.find("ITALIC") != std::string::npos || name.find("OBLIQUE") != std::string::npos;
+	if (name.find("SYMBOL") != std::string::npos) return "Symbol";
+	if (name.find("ZAPF") != std::string::npos) return "ZapfDingbats";
+	std::string family = name.find("COURIER") != std::string::npos ? "Courier" : name.find("TIMES") != std::string::npos ? "Times" : "Helvetica";
+	if (family == "Times") return bold && italic ? "Times-BoldItalic" : bold ? "Times-Bold" : italic ? "Times-Italic" : "Times-Roman";
+	std::string style = bold && italic ? "-BoldOblique" : bold ? "-Bold" : italic ? "-Oblique" : "";
+	return family + style;
+}
+
+std::string num(double v) { return QUtil::double_to_string(v, 3); }
+
+}	// namespace
+
+EXPORT int PXCp_AddWatermark(int pdf, const Watermark *w)
+{
+	DOC_OR_FAIL;
+	if (!w) return fail(ERR_ARG);
+	return guard(ERR_PDF, [&] {
+		auto all = pages(d);
+		QPDFObjectHandle res = QPDFObjectHandle::parse("<< /ExtGState << /GSwm << /ca 1 /CA 1 >> >> >>");
+		res.getKey("/ExtGState").getKey("/GSwm").replaceKey("/ca", QPDFObjectHandle::newReal(w->m_Opacity / 255.0, 3));
+		res.getKey("/ExtGState").getKey("/GSwm").replaceKey("/CA", QPDFObjectHandle::newReal(w->m_Opacity / 255.0, 3));
+		double a = w->m_Angle * M_PI / 180, ca = cos(a), sa = sin(a);
+		std::string body;
+		if (w->m_Type == 0) {
+			std::string text = fixed(w->m_Text, 256), font = base_font(fixed(w->m_FontName, 64));
+			QPDFObjectHandle f = QPDFObjectHandle::parse("<< /Type /Font /Subtype /Type1 /Encoding /WinAnsiEncoding >>");
+			f.replaceKey("/BaseFont", QPDFObjectHandle::newName("/" + font));
+			res.replaceKey("/Font", QPDFObjectHandle::newDictionary());
+			res.getKey("/Font").replaceKey("/Fwm", d->pdf->makeIndirectObject(f));
+			double width = text.size() * w->m_FontSize * (font.rfind("Courier", 0) == 0 ? 0.6 : 0.5);
+			int c = w->m_FColor;
+			std::string rgb = num((c & 255) / 255.0) + " " + num((c >> 8 & 255) / 255.0) + " " + num((c >> 16 & 255) / 255.0);
+			body = rgb + " rg " + rgb + " RG " + std::to_string(w->m_LineWidth) + " w BT /Fwm " + std::to_string(w->m_FontSize) +
+				" Tf " + std::to_string(w->m_Mode) + " Tr " + num(-width / 2) + " " + num(-w->m_FontSize / 3.0) + " Td " +
+				QPDFObjectHandle::newString(text).unparse() + " Tj ET";
+		} else {
+			Magick::Image img(fixed(w->m_FileName, 260));
+			double iw = w->m_Width, ih = w->m_Height;
+			if (w->m_bKeepAspect) {
+				double k = std::min(iw / img.columns(), ih / img.rows());
+				iw = img.columns() * k;
+				ih = img.rows() * k;
+			}
+			Magick::Blob rgb;
+			img.magick("RGB");
+			img.depth(8);
+			img.write(&rgb);
+			QPDFObjectHandle x = d->pdf->newStream(std::string((const char *)rgb.data(), rgb.length()));
+			QPDFObjectHandle dict = x.getDict();
+			dict.replaceKey("/Type", QPDFObjectHandle::newName("/XObject"));
+			dict.replaceKey("/Subtype", QPDFObjectHandle::newName("/Image"));
+			dict.replaceKey("/Width", QPDFObjectHandle::newInteger(img.columns()));
+			dict.replaceKey("/Height", QPDFObjectHandle::newInteger(img.rows()));
+			dict.replaceKey("/ColorSpace", QPDFObjectHandle::newName("/DeviceRGB"));
+			dict.replaceKey("/BitsPerComponent", QPDFObjectHandle::newInteger(8));
+			res.replaceKey("/XObject", QPDFObjectHandle::newDictionary());
+			res.getKey("/XObject").replaceKey("/Iwm", x);
+			body = num(iw) + " 0 0 " + num(ih) + " " + num(-iw / 2) + " " + num(-ih / 2) + " cm /Iwm Do";
+		}
+		for (int i = 0; i < (int)all.size(); i++) {
+			int p = w->m_PlaceType;
+			if (!(p == -1 || (p == -2 && i % 2 == 1) || (p == -3 && i % 2 == 0) || p == i)) continue;
+			QPDFPageObjectHelper &page = all[i];
+			QPDFObjectHandle::Rectangle box = page.getMediaBox().getArrayAsRectangle();
+			std::string content = "q /GSwm gs " + num(ca) + " " + num(sa) + " " + num(-sa) + " " + num(ca) + " " +
+				num((box.llx + box.urx) / 2) + " " + num((box.lly + box.ury) / 2) + " cm " + body + " Q\n";
+			/* Resource names of their own, so the page's names are left alone. */
+			QPDFObjectHandle pres = page.getObjectHandle().getKey("/Resources");
+			if (!pres.isDictionary()) {
+				pres = QPDFObjectHandle::newDictionary();
+				page.getObjectHandle().replaceKey("/Resources", pres);
+			}
+			pres.mergeResources(res);
+			page.addPageContents(QPDFObjectHandle::newStream(d->pdf.get(), "q\n"), true);
+			page.addPageContents(QPDFObjectHandle::newStream(d->pdf.get(), "Q\n"), false);
+			page.addPageContents(QPDFObjectHandle::newStream(d->pdf.get(), content), w->m_PlaceOrder == 1);
+		}
+		return 0;
+	});
+}
+
+/* ---- text ---- */
+
+EXPORT int PXCp_GetPageTextW(int pdf, int page, char16_t *buf, int *len)
+{
+	DOC_OR_FAIL;
+	PAGE_OR_FAIL(page);
+	return guard(ERR_PDF, [&] {
+		QPDFWriter w(*d->pdf);
+		w.setOutputMemory();
+		w.write();
+		std::shared_ptr<Buffer> out(w.getBufferSharedPointer());
+		std::unique_ptr<poppler::document> doc(poppler::document::load_from_raw_data((const char *)out->getBuffer(), (int)out->getSize()));
+		std::unique_ptr<poppler::page> pg(doc ? doc->create_page(page) : nullptr);
+		if (!pg) return fail(ERR_PDF, "cannot read the page");
+		poppler::byte_array text = pg->text(poppler::rectf(), poppler::page::physical_layout).to_utf8();
+		return give_text(utf16(std::string(text.begin(), text.end())), buf, len);
+	});
 }
