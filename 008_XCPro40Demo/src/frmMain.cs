@@ -3,6 +3,7 @@ using System.Drawing;
 using System.ComponentModel;
 using System.Windows.Forms;
 using System.Runtime.InteropServices;//for ShellExecute
+using XcPro40Demo;
 
 namespace XCPro40Demo
 {
@@ -371,9 +372,9 @@ namespace XCPro40Demo
 				}
 				case 8:
 				{
-					frm = new frmWatermarks();									 
+					frm = new frmWatermark();									 
 					rest = frm.ShowDialog(this);
-					str = ((frmWatermarks)frm).GetOutputStr();							
+					str = ((frmWatermark)frm).GetOutputStr();							
 					break;
 				}
 				case 9:
@@ -385,16 +386,16 @@ namespace XCPro40Demo
 				}
 				case 10:
 				{
-					frm = new frmCrop();									 
+					frm = new frmCropPage();									 
 					rest = frm.ShowDialog(this);
-					str = ((frmCrop)frm).GetOutputStr();				
+					str = ((frmCropPage)frm).GetOutputStr();				
 					break;
 				}
 				case 11:
 				{
-					frm = new frmCopy();									 
+					frm = new frmCopyPage();									 
 					rest = frm.ShowDialog(this);
-					str = ((frmCopy)frm).GetOutputStr();				
+					str = ((frmCopyPage)frm).GetOutputStr();				
 					break;
 				}
 				case 12:

@@ -2,7 +2,7 @@
    006_XcPro40Demo/src/XCPro40_Defs.vb (and 007's XCPro_Defs.cs). It hands the work on to qpdf:
    reading and writing documents, copying and removing pages, page boxes and rotation, document
    info, the PDF version, the optimisations, bookmarks and watermarks; ImageMagick saves the
-   images of a page and draws image watermarks; poppler extracts the text. The same library,
+   images of a page and draws image watermarks; poppler extracts the text; OpenSSL signs. The same library,
    loaded as ixclib30, serves the IMG_* calls of the second image engine on the pages it hands
    out. Handles are small integers; failures return a negative code that
    PXCp_Err_FormatErrorCode describes. */
@@ -17,6 +17,9 @@
 #include <Magick++.h>
 #include <cmath>
 #include <unistd.h>
+#include <openssl/err.h>
+#include <openssl/pkcs12.h>
+#include <openssl/pkcs7.h>
 #include <cstdio>
 #include <cstring>
 #include <map>
@@ -29,7 +32,7 @@
 enum {
 	ERR_HANDLE = (int)0x82000001, ERR_ARG = (int)0x82000002, ERR_PAGE = (int)0x82000003,
 	ERR_READ = (int)0x82000004, ERR_WRITE = (int)0x82000005, ERR_PDF = (int)0x82000006,
-	ERR_NO_ITEM = (int)0x82000007, ERR_IMAGE = (int)0x82000008, ERR_NO_BOX = (int)0x820F2716
+	ERR_NO_ITEM = (int)0x82000007, ERR_IMAGE = (int)0x82000008, ERR_CERT = (int)0x82000009, ERR_SIGN = (int)0x8200000A, ERR_NO_BOX = (int)0x820F2716
 };
 
 namespace {
@@ -353,6 +356,8 @@ EXPORT int PXCp_Err_FormatErrorCode(int code, char *buf, int maxlen)
 	case ERR_NO_BOX: text = "The page has no such box"; break;
 	case ERR_NO_ITEM: text = "No such item"; break;
 	case ERR_IMAGE: text = "Cannot convert the image"; break;
+	case ERR_CERT: text = "Cannot open the certificate (wrong password?)"; break;
+	case ERR_SIGN: text = "Cannot sign the document"; break;
 	default: text = "Unknown error " + std::to_string(code);
 	}
 	if (code == last_code && !last_detail.empty()) text += ": " + last_detail;
@@ -867,4 +872,116 @@ EXPORT int PXCp_GetPageTextW(int pdf, int page, char16_t *buf, int *len)
 		poppler::byte_array text = pg->text(poppler::rectf(), poppler::page::physical_layout).to_utf8();
 		return give_text(utf16(std::string(text.begin(), text.end())), buf, len);
 	});
+}
+
+/* ---- signing ---- */
+
+namespace {
+
+const int SIG_BYTES = 8192;	// room for the DER signature in /Contents
+const std::string RANGE_MARK = "[ 0 1000000000 1000000000 1000000000 ]";
+
+std::string openssl_error()
+{
+	char buf[256] = "";
+	ERR_error_string_n(ERR_get_error(), buf, sizeof buf);
+	return buf;
+}
+
+/* A detached PKCS#7 signature over data with the certificate and key in a PKCS#12 file. */
+int pkcs7(const std::string &p12file, const std::string &password, const std::string &data, std::string &der)
+{
+	FILE *f = fopen(p12file.c_str(), "rb");
+	if (!f) return fail(ERR_READ, p12file);
+	PKCS12 *p12 = d2i_PKCS12_fp(f, nullptr);
+	fclose(f);
+	EVP_PKEY *key = nullptr;
+	X509 *cert = nullptr;
+	STACK_OF(X509) *ca = nullptr;
+	if (!p12 || !PKCS12_parse(p12, password.c_str(), &key, &cert, &ca)) {
+		PKCS12_free(p12);
+		return fail(ERR_CERT, openssl_error());
+	}
+	PKCS12_free(p12);
+	BIO *in = BIO_new_mem_buf(data.data(), (int)data.size());
+	PKCS7 *sig = PKCS7_sign(cert, key, ca, in, PKCS7_DETACHED | PKCS7_BINARY);
+	int ret = 0;
+	unsigned char *out = nullptr;
+	int n = sig ? i2d_PKCS7(sig, &out) : -1;
+	if (n <= 0 || n > SIG_BYTES) ret = fail(ERR_SIGN, openssl_error());
+	else der.assign((const char *)out, n);
+	OPENSSL_free(out);
+	PKCS7_free(sig);
+	BIO_free(in);
+	EVP_PKEY_free(key);
+	X509_free(cert);
+	sk_X509_pop_free(ca, X509_free);
+	return ret;
+}
+
+}	// namespace
+
+/* Writes the document to outFile with a signature field on its first page and a detached
+   PKCS#7 signature over the file's byte range. */
+EXPORT int PXCp_SignDocumentW(int pdf, const char16_t *certFile, const char16_t *password, const char16_t *reason,
+	const char16_t *location, const char16_t *outFile)
+{
+	DOC_OR_FAIL;
+	std::string out;
+	int ret = guard(ERR_PDF, [&] {
+		auto all = pages(d);
+		if (all.empty()) return fail(ERR_PAGE, "no pages");
+		QPDFObjectHandle sig = QPDFObjectHandle::parse("<< /Type /Sig /Filter /Adobe.PPKLite /SubFilter /adbe.pkcs7.detached >>");
+		sig.replaceKey("/ByteRange", QPDFObjectHandle::parse(RANGE_MARK));
+		sig.replaceKey("/Contents", QPDFObjectHandle::newString(std::string(SIG_BYTES, '\0')));
+		sig.replaceKey("/Reason", QPDFObjectHandle::newUnicodeString(utf8(reason)));
+		sig.replaceKey("/Location", QPDFObjectHandle::newUnicodeString(utf8(location)));
+		sig.replaceKey("/M", QPDFObjectHandle::newString(QUtil::qpdf_time_to_pdf_time(QUtil::get_current_qpdf_time())));
+		QPDFObjectHandle field = d->pdf->makeIndirectObject(QPDFObjectHandle::parse(
+			"<< /FT /Sig /T (Signature1) /Type /Annot /Subtype /Widget /Rect [0 0 0 0] /F 132 >>"));
+		field.replaceKey("/V", d->pdf->makeIndirectObject(sig));
+		QPDFObjectHandle page = all[0].getObjectHandle();
+		field.replaceKey("/P", page);
+		if (!page.getKey("/Annots").isArray()) page.replaceKey("/Annots", QPDFObjectHandle::newArray());
+		page.getKey("/Annots").appendItem(field);
+		QPDFObjectHandle form = d->pdf->getRoot().getKey("/AcroForm");
+		if (!form.isDictionary()) {
+			form = QPDFObjectHandle::newDictionary();
+			d->pdf->getRoot().replaceKey("/AcroForm", form);
+		}
+		if (!form.getKey("/Fields").isArray()) form.replaceKey("/Fields", QPDFObjectHandle::newArray());
+		form.getKey("/Fields").appendItem(field);
+		form.replaceKey("/SigFlags", QPDFObjectHandle::newInteger(3));
+		QPDFWriter w(*d->pdf);
+		w.setOutputMemory();
+		w.setObjectStreamMode(qpdf_o_disable);
+		w.write();
+		std::shared_ptr<Buffer> b(w.getBufferSharedPointer());
+		out.assign((const char *)b->getBuffer(), b->getSize());
+		return 0;
+	});
+	if (ret) return ret;
+	size_t contents = out.find("<" + std::string(2 * SIG_BYTES, '0') + ">"), range = out.find(RANGE_MARK);
+	if (contents == std::string::npos || range == std::string::npos) return fail(ERR_SIGN, "no room for the signature");
+	size_t after = contents + 2 * SIG_BYTES + 2;
+	char marks[64];
+	snprintf(marks, sizeof marks, "[ 0 %zu %zu %zu", contents, after, out.size() - after);
+	std::string r = marks;
+	r += std::string(RANGE_MARK.size() - r.size() - 1, ' ') + "]";
+	out.replace(range, r.size(), r);
+	std::string der;
+	if ((ret = pkcs7(utf8(certFile), utf8(password), out.substr(0, contents) + out.substr(after), der))) return ret;
+	static const char hex[] = "0123456789abcdef";
+	for (size_t i = 0; i < der.size(); i++) {
+		out[contents + 1 + 2 * i] = hex[(unsigned char)der[i] >> 4];
+		out[contents + 2 + 2 * i] = hex[(unsigned char)der[i] & 15];
+	}
+	std::string path = utf8(outFile);
+	FILE *f = fopen(path.c_str(), "wb");
+	if (!f || fwrite(out.data(), 1, out.size(), f) != out.size()) {
+		if (f) fclose(f);
+		return fail(ERR_WRITE, path);
+	}
+	fclose(f);
+	return 0;
 }

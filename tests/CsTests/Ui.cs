@@ -53,16 +53,21 @@ namespace Tests
 					FieldInfo text = f.GetType().GetField("msgbox_text", all);
 					if (text != null)
 						messages.Add((string)text.GetValue(f));
+					// Stopped meanwhile, so an answer may itself answer the dialogs it opens.
+					timer.Stop();
 					if (next < answers.Length)
 						answers[next++](f);
 					else if (text != null)
 						f.Close();
+					if (!timer.Tag.Equals(true))
+						timer.Start();
 					return;
 				}
 			};
+			timer.Tag = false;
 			timer.Start();
 			try { action(); }
-			finally { timer.Stop(); timer.Dispose(); }
+			finally { timer.Tag = true; timer.Stop(); timer.Dispose(); }
 			return messages;
 		}
 
