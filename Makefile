@@ -1,6 +1,6 @@
 # Builds the native stand-ins, then the .NET programs and tests; `make test` runs the tests.
 STUBS    = user32 netlib40 pdfxc shell32 xcpro40
-PROJECTS = 001_PDFXC/example/Example.csproj 006_XcPro40Demo/src/XcPro40Demo.vbproj 003_IxneTro/src/IxneTroCS.csproj 004_IxneTro/src/IxneTro.vbproj 002_NetMail/src/NetMail.vbproj 008_XCPro40Demo/src/XCPro40DemoCS.csproj tests/CsTests/CsTests.csproj tests/VbTests/VbTests.vbproj
+PROJECTS = 001_PDFXC/example/Example.csproj 007_XCProDemoaspnet/src/XCProDemo_aspnet.csproj stubs/webhost/WebHost.csproj 006_XcPro40Demo/src/XcPro40Demo.vbproj 003_IxneTro/src/IxneTroCS.csproj 004_IxneTro/src/IxneTro.vbproj 002_NetMail/src/NetMail.vbproj 008_XCPro40Demo/src/XCPro40DemoCS.csproj tests/CsTests/CsTests.csproj tests/VbTests/VbTests.vbproj
 TESTS    = tests/CsTests/bin/Debug/net48/CsTests.dll tests/VbTests/bin/Debug/net48/VbTests.dll
 RUNNER   = $(HOME)/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 LIBS_netlib40 = -lcurl

@@ -129,7 +129,7 @@ namespace XCProDemo_aspnet
 					return strFile;
 				}
 				
-				strFile = page.MapPath(page.Request.ApplicationPath + "\\tmp\\" + fileName + ".pdf");
+				strFile = page.MapPath(page.Request.ApplicationPath + "/tmp/" + fileName + ".pdf");
 				postedFile.SaveAs(strFile);
 			}
 			catch(Exception ex)
