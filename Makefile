@@ -25,7 +25,7 @@ stubs/lib/lib%.so: stubs/%/*.cpp
 	$(CXX) -std=c++17 -shared -fPIC -O2 -Wall -fvisibility=hidden -o $@ $^ $(LIBS_$*)
 
 test: all
-	@xvfb-run -a sh -c 'for t in $(TESTS); do mono $(RUNNER) $$t -parallel none -noappdomain; done' | tee test.log; \
+	@xvfb-run -a -s '-screen 0 1280x1024x24 -noreset' sh -c 'for t in $(TESTS); do mono $(RUNNER) $$t -parallel none -noappdomain; done' | tee test.log; \
 	awk -v runs=$(words $(TESTS)) '/Total:/ { gsub(",", ""); n++; t += $$3; f += $$5 + $$7 } \
 	  END { if (n < runs) f++; printf "%d passed, %d failed\n", t - f, f; exit (f > 0 || t == 0) }' test.log
 
