@@ -66,7 +66,7 @@ Public Class WIA_Def
 
     ' Get Devices
     Declare Function SXC_WIAGetAllDevices Lib "xcscan40" _
-        (ByVal wiaObject As Integer, ByRef pInfo As WIA_Device_Information, ByVal Count As Integer) As Integer
+        (ByVal wiaObject As Integer, <[In], Out> ByVal pInfo() As WIA_Device_Information, ByVal Count As Integer) As Integer
     ''' <summary>
     ''' pInfo is the first element of a caller-allocated array that the native side fills for Count
     ''' devices.
@@ -229,7 +229,7 @@ Public Class WiaCallbackClass
             m_wh.AddLog("Got data from scaner. DataSize is: " + DataSize.ToString())
             ' A zero size or a null pointer marks the end of the transfer. It is logged but not
             ' forwarded as a scanned page.
-            If DataSize = 0 Or pData.ToInt32() = 0 Then
+            If DataSize = 0 Or pData = IntPtr.Zero Then
                 m_wh.AddLog("End of data transfer")
                 Return
             End If
@@ -454,8 +454,8 @@ Public Class WiaHelper
         ' Visual Basic array bounds are inclusive, so this allocates DevNum + 1 elements. For
         ' example, DevNum = 3 gives 4 elements, indexes 0 to 3.
         Dim arr(DevNum) As WIA_Def.WIA_Device_Information
-        ' arr(0) is passed by reference as the start of the buffer the native side fills.
-        ret = WIA_Def.SXC_WIAGetAllDevices(m_object, arr(0), DevNum)
+        ' The whole array goes to the native side, which fills DevNum elements.
+        ret = WIA_Def.SXC_WIAGetAllDevices(m_object, arr, DevNum)
         Debuggi.WriteLine("SXC_GetSourcesInfo", ret)
         ' pInfo is assigned before the result check, so the caller receives the array even when
         ' the next line throws.
@@ -766,6 +766,23 @@ Public Class WiaScaner
         ' reach OnScan.
         m_helper = New WiaHelper(True, m_parent, m_log)
         AddHandler m_helper.ScanerMsg, AddressOf OnScan
+    End Sub
+
+    ' Delete WIA object
+    Sub Uninit()
+        If ShowErrIfNeed() Then
+            Return
+        End If
+        m_helper.Dispose()
+        m_helper = Nothing
+    End Sub
+
+    ' Select device using the library's UI
+    Sub SelectDataSourceUI()
+        If ShowErrIfNeed() Then
+            Return
+        End If
+        m_helper.SelectDeviceUI()
     End Sub
 
     ' Select device by ID

@@ -12,7 +12,7 @@ Partial Class frmChild
 		End If
 		MyBase.Dispose(disposing)
 
-		If m_BitmapData.ToInt32 > 0 Then
+		If m_BitmapData <> IntPtr.Zero Then
 			Marshal.FreeHGlobal(m_BitmapData)
 		End If
 	End Sub

@@ -17,7 +17,7 @@ Partial Public Class frmChild
 	End Function
 	<DllImport("gdi32")> Public Shared Function CreateCompatibleDC(ByVal hdc As Integer) As Integer
 	End Function
-	<DllImport("gdi32")> Public Shared Function CreateDIBitmap(ByVal hdc As Integer, ByVal lpbmih As Integer, ByVal fdwInit As Integer, ByVal lpbInit As Integer, ByVal lpbmi As Integer, ByVal fuUsage As Integer) As Integer
+	<DllImport("gdi32")> Public Shared Function CreateDIBitmap(ByVal hdc As Integer, ByVal lpbmih As IntPtr, ByVal fdwInit As Integer, ByVal lpbInit As IntPtr, ByVal lpbmi As IntPtr, ByVal fuUsage As Integer) As Integer
 	End Function
 
 	<DllImport("gdi32")> Public Shared Function SelectObject(ByVal hdc As Integer, ByVal obj As Integer) As Integer
@@ -119,7 +119,7 @@ Partial Public Class frmChild
 		Dim filename As String = ""
 
 		' A zero size or null pointer means Initialize never got the image data.
-		If m_DataSize = 0 Or m_BitmapData.ToInt32 = 0 Then
+		If m_DataSize = 0 Or m_BitmapData = IntPtr.Zero Then
 			ErrorBox(Me, "There is no data to save!")
 			Return False
 		End If
@@ -170,7 +170,7 @@ Partial Public Class frmChild
 			' The buffer is a packed DIB: header, then palette, then pixel bits, so the bits
 			' start biSize + PaletteSize bytes in. The 4 is CBM_INIT, which makes GDI copy
 			' those bits into the new bitmap.
-			Dim bm As Integer = CreateDIBitmap(hdc, Me.m_BitmapData.ToInt32, 4, Me.m_BitmapData.ToInt32 + BitmapInfoHeader.biSize + PaletteSize, Me.m_BitmapData.ToInt32, 0)
+			Dim bm As Integer = CreateDIBitmap(hdc, Me.m_BitmapData, 4, Me.m_BitmapData + BitmapInfoHeader.biSize + PaletteSize, Me.m_BitmapData, 0)
 			Dim oldBm As Integer = SelectObject(memdc, bm)
 			Dim Image As Integer = 0
 			hr = PXC_AddImageFromHBITMAP(pdf, New IntPtr(bm), pPaletteBuf, Image)
@@ -200,5 +200,42 @@ Partial Public Class frmChild
 			Return True
 		End If
 	End Function
+
+	''' <summary>
+	''' Reads a packed DIB (header, colour table, rows): size, pixel format, colour table and its
+	''' size in bytes (with the BI_BITFIELDS masks), and the rows as a Bitmap takes them, top row
+	''' first, so the page shows upright.
+	''' </summary>
+	Private Sub GetBitmapInfo(ByVal pData As IntPtr, ByVal DataSize As Integer, ByRef width As Integer, ByRef height As Integer, _
+		ByRef format As Imaging.PixelFormat, ByRef pPaletteBuf As IntPtr, ByRef PaletteSize As Integer, ByRef stride As Integer, _
+		ByRef pBits As IntPtr, ByRef header As BITMAPINFOHEADER)
+		header = CType(Marshal.PtrToStructure(pData, GetType(BITMAPINFOHEADER)), BITMAPINFOHEADER)
+		width = header.biWidth
+		height = Math.Abs(header.biHeight)
+		Select Case header.biBitCount
+			Case 1 : format = Imaging.PixelFormat.Format1bppIndexed
+			Case 4 : format = Imaging.PixelFormat.Format4bppIndexed
+			Case 8 : format = Imaging.PixelFormat.Format8bppIndexed
+			Case 16 : format = Imaging.PixelFormat.Format16bppRgb555
+			Case 24 : format = Imaging.PixelFormat.Format24bppRgb
+			Case 32 : format = Imaging.PixelFormat.Format32bppRgb
+			Case Else : Throw New ApplicationException("Unsupported bitmap: " & header.biBitCount.ToString() & " bits per pixel")
+		End Select
+		Dim colors As Integer = header.biClrUsed
+		If colors = 0 And header.biBitCount <= 8 Then colors = 1 << header.biBitCount
+		PaletteSize = colors * 4
+		If header.biCompression = BI_BITFIELDS Then PaletteSize += 12
+		pPaletteBuf = If(PaletteSize > 0, pData + header.biSize, IntPtr.Zero)
+		stride = ((width * header.biBitCount + 31) \ 32) * 4
+		If header.biSize + PaletteSize + stride * height > DataSize Then
+			Throw New ApplicationException("The bitmap data is too short")
+		End If
+		pBits = pData + header.biSize + PaletteSize
+		' A bottom-up DIB (positive height) starts with the last row: start from it and step back.
+		If header.biHeight > 0 Then
+			pBits = pBits + stride * (height - 1)
+			stride = -stride
+		End If
+	End Sub
 
 End Class

@@ -79,6 +79,62 @@ Partial Public Class frmMain
         m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_TwainScaner.Uninit))
     End Sub
 
+    Private Sub mnuTwain_DS_SelDef_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTwain_DS_SelDef.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_TwainScaner.SelectDefaultSource))
+    End Sub
+
+    Private Sub mnuTwain_DS_GetSrcNum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTwain_DS_GetSrcNum.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_TwainScaner.ShowSourcesNumber))
+    End Sub
+
+    Private Sub mnuTwain_DS_Open_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTwain_DS_Open.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_TwainScaner.OpenSource))
+    End Sub
+
+    Private Sub mnuTwain_DS_Close_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTwain_DS_Close.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_TwainScaner.CloseSource))
+    End Sub
+
+    Private Sub mnuTwain_GetOSEStat_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTwain_GetOSEStat.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_TwainScaner.ShowStatus))
+    End Sub
+
+    Private Sub mnuTwain_ScanOpt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTwain_ScanOpt.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_TwainScaner.ShowScanOptions))
+    End Sub
+
+    Private Sub mnuTwain_CorrectBC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTwain_CorrectBC.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_TwainScaner.CorrectBrightnessContrast))
+    End Sub
+
+#End Region
+
+#Region "WIA"
+
+    Private Sub mnuWia_CreateObj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWia_CreateObj.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_WiaScaner.Init))
+    End Sub
+
+    Private Sub mnuWia_SelDevUI_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWia_SelDevUI.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_WiaScaner.SelectDataSourceUI))
+    End Sub
+
+    Private Sub mnuWia_SelDevbyID_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWia_SelDevbyID.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_WiaScaner.SelectDataSourceByID))
+    End Sub
+
+    Private Sub mnuWia_DoTransUI_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWia_DoTransUI.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_WiaScaner.ScanUI))
+    End Sub
+
+    Private Sub mnuWia_DoTrans_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWia_DoTrans.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_WiaScaner.Scan))
+    End Sub
+
+    Private Sub mnuWia_DelObj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWia_DelObj.Click
+        m_Caller.CallDemoFunc(Me, New Caller.DemoFunc(AddressOf m_WiaScaner.Uninit))
+    End Sub
+
 #End Region
 
 #End Region

@@ -1,7 +1,7 @@
 /* Stand-in for the pdfxc PDF-creation library, written from the declarations in
    001_PDFXC/src/PDFXC_Funcs.cs. It hands the work on to libharu: documents, pages, paths,
-   colours, text, outlines and document info. Handles are small integers; failures return a
-   negative code. */
+   colours, text, outlines, document info and images (read back from the gdi32 stand-in's
+   bitmaps). Handles are small integers; failures return a negative code. */
 #include <hpdf.h>
 #include <math.h>
 #include <stdlib.h>
@@ -446,4 +446,84 @@ int PXC_WriteDocumentA(int pdf, const char *filename)
 	if (st == HPDF_OK) st = HPDF_SaveToFile(d->pdf, path);
 	free(path);
 	return result(st);
+}
+
+/* ---- images ---- */
+
+/* From the gdi32 stand-in: the header, colour table and rows of a bitmap. */
+int GetDIBits(int hdc, int hbm, unsigned start, unsigned lines, void *bits, void *bmi, unsigned usage);
+
+#define MAX_IMAGES 256
+static struct { int doc; HPDF_Image image; double w, h; } images[MAX_IMAGES];
+static int nimages;
+
+/* Reads the bitmap as a DIB and adds it as an RGB or grey image; its size in points follows
+   the bitmap's resolution (72 dpi when it has none). */
+int PXC_AddImageFromHBITMAP(int pdf, intptr_t hbitmap, intptr_t palette, int *image)
+{
+	doc_t *d = get_doc(pdf);
+	uint8_t info[40 + 256 * 4], *bits, *raw;
+	int w, h, bpp, stride, x, y, colors, gray = 1, i;
+	double dpix, dpiy;
+	HPDF_Image img;
+	if (!d) return ERR_HANDLE;
+	if (!image || nimages == MAX_IMAGES || !GetDIBits(0, (int)hbitmap, 0, 0, NULL, info, 0)) return ERR_ARG;
+	w = *(int32_t *)(info + 4);
+	h = *(int32_t *)(info + 8);
+	bpp = *(int16_t *)(info + 14);
+	if (w <= 0 || h == 0 || (bpp != 1 && bpp != 4 && bpp != 8 && bpp != 24 && bpp != 32)) return ERR_ARG;
+	colors = bpp > 8 ? 0 : *(int32_t *)(info + 32) ? *(int32_t *)(info + 32) : 1 << bpp;
+	for (i = 0; i < colors; i++)
+		if (info[40 + 4 * i] != info[41 + 4 * i] || info[41 + 4 * i] != info[42 + 4 * i]) gray = 0;
+	if (bpp > 8) gray = 0;
+	stride = (w * bpp + 31) / 32 * 4;
+	bits = malloc((size_t)stride * abs(h));
+	GetDIBits(0, (int)hbitmap, 0, abs(h), bits, info, 0);
+	raw = malloc((size_t)w * abs(h) * 3);
+	for (y = 0; y < abs(h); y++) {
+		/* Rows are stored bottom-up unless the height is negative. */
+		const uint8_t *row = bits + (size_t)(h > 0 ? abs(h) - 1 - y : y) * stride;
+		for (x = 0; x < w; x++) {
+			uint8_t *out = raw + ((size_t)y * w + x) * (gray ? 1 : 3);
+			if (bpp >= 24) {
+				out[0] = row[x * bpp / 8 + 2];
+				out[1] = row[x * bpp / 8 + 1];
+				out[2] = row[x * bpp / 8];
+			} else {
+				int v = bpp == 8 ? row[x] : bpp == 4 ? row[x / 2] >> (x % 2 ? 0 : 4) & 15 : row[x / 8] >> (7 - x % 8) & 1;
+				const uint8_t *c = info + 40 + 4 * v;
+				out[0] = c[2];
+				if (!gray) { out[1] = c[1]; out[2] = c[0]; }
+			}
+		}
+	}
+	img = HPDF_LoadRawImageFromMem(d->pdf, raw, w, abs(h), gray ? HPDF_CS_DEVICE_GRAY : HPDF_CS_DEVICE_RGB, 8);
+	free(bits);
+	free(raw);
+	if (!img) return result(d->error);
+	dpix = *(int32_t *)(info + 24) * 0.0254;
+	dpiy = *(int32_t *)(info + 28) * 0.0254;
+	images[nimages].doc = pdf - 1;
+	images[nimages].image = img;
+	images[nimages].w = w * 72.0 / (dpix > 1 ? dpix : 72);
+	images[nimages].h = abs(h) * 72.0 / (dpiy > 1 ? dpiy : 72);
+	*image = ++nimages;
+	return 0;
+}
+
+int PXC_GetImageDimension(int pdf, int image, double *width, double *height)
+{
+	if (!get_doc(pdf)) return ERR_HANDLE;
+	if (image < 1 || image > nimages || images[image - 1].doc != pdf - 1 || !width || !height) return ERR_ARG;
+	*width = images[image - 1].w;
+	*height = images[image - 1].h;
+	return 0;
+}
+
+/* (x, y) is the image's top-left corner. */
+int PXC_PlaceImage(int page, int image, double x, double y, double w, double h)
+{
+	PAGE_OR_FAIL;
+	if (image < 1 || image > nimages || images[image - 1].doc != p->doc) return ERR_ARG;
+	return result(HPDF_Page_DrawImage(p->page, images[image - 1].image, x, y - h, w, h));
 }
