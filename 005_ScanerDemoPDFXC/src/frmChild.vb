@@ -204,7 +204,8 @@ Partial Public Class frmChild
 	''' <summary>
 	''' Reads a packed DIB (header, colour table, rows): size, pixel format, colour table and its
 	''' size in bytes (with the BI_BITFIELDS masks), and the rows as a Bitmap takes them, top row
-	''' first, so the page shows upright.
+	''' first, so the page shows upright. A bottom-up DIB is turned top-down in place (rows
+	''' reversed, height negated), because Mono's GDI+ cannot draw a bitmap with a negative stride.
 	''' </summary>
 	Private Sub GetBitmapInfo(ByVal pData As IntPtr, ByVal DataSize As Integer, ByRef width As Integer, ByRef height As Integer, _
 		ByRef format As Imaging.PixelFormat, ByRef pPaletteBuf As IntPtr, ByRef PaletteSize As Integer, ByRef stride As Integer, _
@@ -231,10 +232,14 @@ Partial Public Class frmChild
 			Throw New ApplicationException("The bitmap data is too short")
 		End If
 		pBits = pData + header.biSize + PaletteSize
-		' A bottom-up DIB (positive height) starts with the last row: start from it and step back.
 		If header.biHeight > 0 Then
-			pBits = pBits + stride * (height - 1)
-			stride = -stride
+			Dim rows(stride * height - 1) As Byte
+			Marshal.Copy(pBits, rows, 0, rows.Length)
+			For y As Integer = 0 To height - 1
+				Marshal.Copy(rows, (height - 1 - y) * stride, pBits + y * stride, stride)
+			Next
+			header.biHeight = -height
+			Marshal.WriteInt32(pData, 8, header.biHeight)
 		End If
 	End Sub
 

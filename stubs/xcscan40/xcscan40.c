@@ -100,13 +100,16 @@ static int ink(const char *text, int x0, int y0, int scale, int x, int y)
 	}
 }
 
-/* The test pattern as a packed DIB (header, palette, bottom-up rows); *size gets its length. */
+/* The test pattern as a packed DIB (header, palette, bottom-up rows); *size gets its length.
+   Colour pages come as 32-bit pixels (blue, green, red, and 255 in the unused byte, which
+   Mono's GDI+ would otherwise take for full transparency), grey as 8-bit with a grey colour
+   table, black and white as 1-bit. */
 static uint8_t *make_page(const scanner_t *s, int *size)
 {
 	const model_t *m = &models[s->device];
 	int w = (int)((s->right - s->left) * s->xres + 0.5), h = (int)((s->bottom - s->top) * s->yres + 0.5);
-	int bpp = s->pixeltype == PT_BW ? 1 : s->pixeltype == PT_GRAY ? 8 : 24;
-	int colors = bpp == 24 ? 0 : 1 << bpp;
+	int bpp = s->pixeltype == PT_BW ? 1 : s->pixeltype == PT_GRAY ? 8 : 32;
+	int colors = bpp == 32 ? 0 : 1 << bpp;
 	int stride = (w * bpp + 31) / 32 * 4, x, y, i, scale = s->yres / 50 > 1 ? s->yres / 50 : 1;
 	int offset = 40 + 4 * colors;
 	char line2[32];
@@ -146,10 +149,11 @@ static uint8_t *make_page(const scanner_t *s, int *size)
 				rgb[i] = (rgb[i] - 128) * k + 128 + b;
 				rgb[i] = rgb[i] < 0 ? 0 : rgb[i] > 255 ? 255 : rgb[i];
 			}
-			if (bpp == 24) {
-				row[3 * x] = (uint8_t)rgb[2];
-				row[3 * x + 1] = (uint8_t)rgb[1];
-				row[3 * x + 2] = (uint8_t)rgb[0];
+			if (bpp == 32) {
+				row[4 * x] = (uint8_t)rgb[2];
+				row[4 * x + 1] = (uint8_t)rgb[1];
+				row[4 * x + 2] = (uint8_t)rgb[0];
+				row[4 * x + 3] = 255;
 			} else {
 				double gray = 0.299 * rgb[0] + 0.587 * rgb[1] + 0.114 * rgb[2];
 				if (bpp == 8) row[x] = (uint8_t)gray;

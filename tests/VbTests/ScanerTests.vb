@@ -29,6 +29,8 @@ Public Class ScanerTests
                                                      End Sub)
             Menu(main, "mnuWia_DoTrans")
             Assert.Equal(New Size(850, 1100), Page(main).Size)
+            ' Upright: the colour band lies just below the middle.
+            Assert.NotEqual(Color.White.ToArgb(), Page(main).GetPixel(425, 570).ToArgb())
             main.MdiChildren(0).Activate()
             Dim shown = MenuAnswering(main, "mnuFile_Save", Ui.File(pdf))
             Assert.Empty(shown)
