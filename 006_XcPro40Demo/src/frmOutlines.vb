@@ -321,7 +321,7 @@ Public Class frmOutlines
                     0)
         ' Zeroing the handle makes frmOutlines_Closed skip PXCp_Delete.
         m_pdf = 0
-        Me.Close()
+        DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>

@@ -56,28 +56,34 @@ Public Class XcProMoreTests
         PDFXC_Funcs.PXC_ReleaseDocument(pdf)
 
         Dim out As String = Path.Combine(Server.TempFolder(), "out.pdf")
-        Using dlg As New frmOutlines()
-            dlg.Show()
-            Pick(dlg, "btnInputPDF", input)
-            Dim tree As TreeView = Ui.Get(Of TreeView)(dlg, "treeView")
-            Dim rootNode As TreeNode = tree.Nodes(0)
-            Assert.Equal({"Old", "Gone"}, rootNode.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
-            tree.SelectedNode = rootNode
-            Ui.Answer(Sub() Ui.Click(dlg, "btnNew"), Sub(f)
-                                                         Ui.Get(Of TextBox)(f, "txtTitle").Text = "New"
-                                                         Ui.Get(Of NumericUpDown)(f, "udPage").Value = 2
-                                                         Ui.Click(f, "btnOK")
-                                                     End Sub)
-            tree.SelectedNode = rootNode.Nodes(0)
-            Ui.Answer(Sub() Ui.Click(dlg, "btnEdit"), Sub(f)
-                                                          Assert.Equal("Old", Ui.Get(Of TextBox)(f, "txtTitle").Text)
-                                                          Ui.Get(Of TextBox)(f, "txtTitle").Text = "Renamed"
-                                                          Ui.Click(f, "btnOK")
-                                                      End Sub)
-            tree.SelectedNode = rootNode.Nodes(1)
-            Ui.Click(dlg, "btnDelete")
-            Pick(dlg, "btnOutputPDF", out)
-            Ui.Click(dlg, "btnOK")
+        ' Opened as the program opens it: modal, from the main window's Next. The main window is
+        ' found through 006's assembly, as VB folds 008's namespace XCPro40Demo into this one.
+        Using main As Form = CType(Activator.CreateInstance(GetType(frmOutlines).Assembly.GetType("XcPro40Demo.frmMain")), Form)
+            main.Show()
+            Ui.Get(Of CheckBox)(main, "chkRun").Checked = False
+            Ui.Get(Of RadioButton)(main, "rdoOutlines").Checked = True
+            Ui.Answer(Sub() Ui.Click(main, "btnNext"), Sub(dlg)
+                Pick(dlg, "btnInputPDF", input)
+                Dim tree As TreeView = Ui.Get(Of TreeView)(dlg, "treeView")
+                Dim rootNode As TreeNode = tree.Nodes(0)
+                Assert.Equal({"Old", "Gone"}, rootNode.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                tree.SelectedNode = rootNode
+                Ui.Answer(Sub() Ui.Click(dlg, "btnNew"), Sub(f)
+                                                             Ui.Get(Of TextBox)(f, "txtTitle").Text = "New"
+                                                             Ui.Get(Of NumericUpDown)(f, "udPage").Value = 2
+                                                             Ui.Click(f, "btnOK")
+                                                         End Sub)
+                tree.SelectedNode = rootNode.Nodes(0)
+                Ui.Answer(Sub() Ui.Click(dlg, "btnEdit"), Sub(f)
+                                                              Assert.Equal("Old", Ui.Get(Of TextBox)(f, "txtTitle").Text)
+                                                              Ui.Get(Of TextBox)(f, "txtTitle").Text = "Renamed"
+                                                              Ui.Click(f, "btnOK")
+                                                          End Sub)
+                tree.SelectedNode = rootNode.Nodes(1)
+                Ui.Click(dlg, "btnDelete")
+                Pick(dlg, "btnOutputPDF", out)
+                Ui.Click(dlg, "btnOK")
+            End Sub)
         End Using
         Dim tree2 As String = Pdfs.Run("python3", "-c ""import json,sys" & vbLf &
             "def w(o): return ','.join(e['title'] + ':' + str(e['destpageposfrom1']) + ('(' + w(e['kids']) + ')' if e['kids'] else '') for e in o)" & vbLf &
