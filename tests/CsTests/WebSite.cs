@@ -64,7 +64,10 @@ namespace Tests
 			return Html;
 		}
 
-		/// <summary>Submits the form with button; fields maps names to values, files names to paths.</summary>
+		/// <summary>
+		/// Submits the form with button (null: a list's own post back); fields maps names to
+		/// values, files names to paths.
+		/// </summary>
 		public string Post(string button, Dictionary<string, string> fields = null, Dictionary<string, string> files = null)
 		{
 			MultipartFormDataContent form = new MultipartFormDataContent();
@@ -84,7 +87,8 @@ namespace Tests
 			}
 			foreach (var f in fields ?? new Dictionary<string, string>())
 				if (f.Value == null) values.Remove(f.Key); else values[f.Key] = f.Value;
-			values[button] = button;
+			if (button != null)
+				values[button] = button;
 			foreach (var v in values)
 				form.Add(new StringContent(v.Value), v.Key);
 			files = files ?? new Dictionary<string, string>();

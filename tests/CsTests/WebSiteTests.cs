@@ -104,8 +104,22 @@ namespace Tests
 		public void TextWatermarkIsWritten()
 		{
 			Browser b = Open(6, Pdfs.Make("a.pdf", 612, 792));
-			b.Post("btnOK", Map("txtWaterText", "DRAFT", "txtFontColor", "FF0000"));
+			b.Post("btnOK", Map("txtWaterText", "DRAFT"));
 			Assert.Contains("DRAFT", Pdfs.Run("pdftotext", b.Download() + " -"));
+		}
+
+		[Fact]
+		public void ImageWatermarkGoesOnItsPageOnly()
+		{
+			string image = Path.Combine(Server.TempFolder(), "mark.png");
+			Pdfs.Run("convert", "-size 60x40 xc:green " + image);
+			Browser b = Open(6, Pdfs.Make("a.pdf", 612, 792, 612, 792, 612, 792));
+			b.Post(null, Map("rdoWaterType", "Image"));
+			b.Post("btnWaterImageAdd", null, Map("inpWaterImage", image));
+			b.Post("btnOK", Map("txtImagePageNumber", "2"));
+			string list = Pdfs.Run("pdfimages", "-list " + b.Download());
+			Assert.Matches("\n +2 +0 image +60 +40 ", list);
+			Assert.Equal(3, list.Split('\n').Length - 1);
 		}
 
 		[Fact]
