@@ -91,6 +91,9 @@ static handle_t *alloc(int *h, int mail)
 
 static void set_str(char **dst, const char *src) { free(*dst); *dst = strdup(src ? src : ""); }
 
+/* The server's reply body is not wanted: only its status counts. */
+static size_t discard(char *data, size_t size, size_t n, void *p) { return size * n; }
+
 static int curl_result(CURLcode rc, const char *errbuf)
 {
 	return rc == CURLE_OK ? 0 : fail(ERR(FAC_CURL, rc), errbuf);
@@ -211,6 +214,7 @@ int NXC_xTP_Send(int xtp, int flags)
 	} else {
 		url = make_url(t->type == Service_HTTPS ? "https" : "http", t->addr, "");
 		curl_easy_setopt(t->curl, CURLOPT_MIMEPOST, t->mime);
+		curl_easy_setopt(t->curl, CURLOPT_WRITEFUNCTION, discard);
 		curl_easy_setopt(t->curl, CURLOPT_HTTPHEADER, t->headers);
 		if (t->proxy_type == ProxyType_Direct)
 			curl_easy_setopt(t->curl, CURLOPT_PROXY, "");
@@ -372,7 +376,7 @@ static void put_base64(buf_t *b, const unsigned char *s, size_t n)
 static int compose(handle_t *m, buf_t *b, int with_bcc)
 {
 	char line[512], date[64];
-	const char *boundary = "=_netlib40_part_boundary";
+	const char *boundary = "=_netlib40_part_boundary", *c;
 	struct curl_slist *a;
 	time_t now = time(NULL);
 	strftime(date, sizeof date, "%a, %d %b %Y %H:%M:%S %z", localtime(&now));
@@ -385,7 +389,11 @@ static int compose(handle_t *m, buf_t *b, int with_bcc)
 		"Content-Type: multipart/mixed; boundary=\"%s\"\r\n\r\n--%s\r\n"
 		"Content-Type: text/plain; charset=utf-8\r\n\r\n", m->subject ? m->subject : "", boundary, boundary);
 	puts_(b, line);
-	puts_(b, m->content ? m->content : "");
+	/* SMTP wants CRLF line ends; a bare LF, as a text box under Mono gives, becomes one. */
+	for (c = m->content ? m->content : ""; *c; c++) {
+		if (*c == '\n' && (c == m->content || c[-1] != '\r')) put(b, "\r", 1);
+		put(b, c, 1);
+	}
 	puts_(b, "\r\n");
 	for (a = m->attach; a; a = a->next) {
 		char *path = strdup(a->data), *alias = strchr(path, '\n'), *mime = strchr(alias + 1, '\n');
@@ -426,6 +434,14 @@ static size_t read_buf(char *dst, size_t size, size_t n, void *p)
 	return k;
 }
 
+/* The envelope takes the address alone: the part inside <...> where "Name <address>" is given. */
+static void envelope(char *dst, size_t n, const char *s)
+{
+	const char *lt = strrchr(s, '<'), *gt = lt ? strchr(lt, '>') : NULL;
+	if (gt) snprintf(dst, n, "%.*s>", (int)(gt - lt), lt);
+	else snprintf(dst, n, "<%s>", s);
+}
+
 static int send_smtp(handle_t *m, buf_t *b)
 {
 	char errbuf[CURL_ERROR_SIZE] = "", from[300], *url;
@@ -436,10 +452,13 @@ static int send_smtp(handle_t *m, buf_t *b)
 	int i;
 	lists[0] = m->to; lists[1] = m->cc; lists[2] = m->bcc;
 	for (i = 0; i < 3; i++)
-		for (l = lists[i]; l; l = l->next) rcpt = curl_slist_append(rcpt, l->data);
+		for (l = lists[i]; l; l = l->next) {
+			envelope(from, sizeof from, l->data);
+			rcpt = curl_slist_append(rcpt, from);
+		}
 	if (!rcpt) { curl_easy_cleanup(c); return ERR(FAC_LIB, E_NORECIPIENT); }
 	url = make_url("smtp", m->addr, "");
-	snprintf(from, sizeof from, "<%s>", m->from ? m->from : "");
+	envelope(from, sizeof from, m->from ? m->from : "");
 	curl_easy_setopt(c, CURLOPT_URL, url);
 	if (m->port > 0) curl_easy_setopt(c, CURLOPT_PORT, (long)m->port);
 	curl_easy_setopt(c, CURLOPT_ERRORBUFFER, errbuf);

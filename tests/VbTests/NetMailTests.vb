@@ -3,12 +3,12 @@ Public Class NetMailTests
     Private Shared Function MailForm(ByVal attachment As String) As NetMail.MainForm
         Dim form As New NetMail.MainForm()
         form.Show()
-        Ui.Get(Of TextBox)(form, "txtFrom").Text = "alice@example.org"
-        Ui.Get(Of TextBox)(form, "txtTo").Text = "bob@example.org; carol@example.org"
+        Ui.Get(Of TextBox)(form, "txtFrom").Text = "Alice <alice@example.org>"
+        Ui.Get(Of TextBox)(form, "txtTo").Text = "Bob <bob@example.org>; carol@example.org"
         Ui.Get(Of TextBox)(form, "txtCC").Text = "dave@example.org"
         Ui.Get(Of TextBox)(form, "txtBCC").Text = "eve@example.org"
         Ui.Get(Of TextBox)(form, "txtSubj").Text = "Quarterly report"
-        Ui.Get(Of TextBox)(form, "txtContent").Text = "Please find the report attached."
+        Ui.Get(Of TextBox)(form, "txtContent").Text = "Please find the report attached." & vbLf & "Regards"
         Ui.Get(Of TextBox)(form, "txtFile").Text = attachment
         Return form
     End Function
@@ -20,11 +20,11 @@ Public Class NetMailTests
     End Function
 
     Private Shared Sub AssertWholeMessage(ByVal message As String)
-        Assert.Contains("From: alice@example.org", message)
-        Assert.Contains("To: bob@example.org, carol@example.org", message)
+        Assert.Contains("From: Alice <alice@example.org>", message)
+        Assert.Contains("To: Bob <bob@example.org>, carol@example.org", message)
         Assert.Contains("Cc: dave@example.org", message)
         Assert.Contains("Subject: Quarterly report", message)
-        Assert.Contains("Please find the report attached.", message)
+        Assert.Contains("Please find the report attached." & vbCrLf & "Regards" & vbCrLf, message)
         Assert.Contains("filename=""report.csv""", message)
         Assert.Contains(Convert.ToBase64String(System.Text.Encoding.ASCII.GetBytes("quarter,total" & vbLf & "Q1,42" & vbLf)), message)
     End Sub
