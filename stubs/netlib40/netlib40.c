@@ -444,7 +444,7 @@ static void envelope(char *dst, size_t n, const char *s)
 
 static int send_smtp(handle_t *m, buf_t *b)
 {
-	char errbuf[CURL_ERROR_SIZE] = "", from[300], *url;
+	char errbuf[CURL_ERROR_SIZE] = "", from[300], addr[300], *url;
 	struct curl_slist *rcpt = NULL, *l;
 	struct curl_slist *lists[3];
 	CURL *c = curl_easy_init();
@@ -453,8 +453,8 @@ static int send_smtp(handle_t *m, buf_t *b)
 	lists[0] = m->to; lists[1] = m->cc; lists[2] = m->bcc;
 	for (i = 0; i < 3; i++)
 		for (l = lists[i]; l; l = l->next) {
-			envelope(from, sizeof from, l->data);
-			rcpt = curl_slist_append(rcpt, from);
+			envelope(addr, sizeof addr, l->data);
+			rcpt = curl_slist_append(rcpt, addr);
 		}
 	if (!rcpt) { curl_easy_cleanup(c); return ERR(FAC_LIB, E_NORECIPIENT); }
 	url = make_url("smtp", m->addr, "");
