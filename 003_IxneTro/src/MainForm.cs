@@ -836,7 +836,7 @@ namespace IxneTro
 						break;
 				}
 
-				for (int i = 0; i < lstHttpHeaders.Items.Count; ++i)
+				for (int i = 0; 0 == nErr && i < lstHttpHeaders.Items.Count; ++i)
 				{
 					nErr = NetLib.NXC_xTP_SetHeaderA(nHandle, lstHttpHeaders.Items[i].Text, lstHttpHeaders.Items[i].SubItems[1].Text);
 					if (0 != nErr)
@@ -844,7 +844,8 @@ namespace IxneTro
 				}
 			}
 
-			nErr = NetLib.NXC_xTP_AddFileA(nHandle, txtField.Text, txtFile.Text, txtRemote.Text);
+			if (0 == nErr)
+				nErr = NetLib.NXC_xTP_AddFileA(nHandle, txtField.Text, txtFile.Text, txtRemote.Text);
 			if (0 == nErr)
 				nErr = NetLib.NXC_xTP_Send(nHandle, dwFlags);
 

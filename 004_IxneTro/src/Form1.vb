@@ -27,6 +27,7 @@ Public Class Form1
             If (m.WParam.ToInt32 = 666) Then
                 frm = New frmAbout
                 frm.ShowDialog(Me)
+                frm.Dispose()
 
             End If
         End If

@@ -709,7 +709,7 @@ Public Class WiaHelper
                 msg = "WIA: Invalid Argument"
         End Select
         AddLog(msg)
-        Return True
+        Return False
     End Function
 End Class
 
@@ -764,6 +764,7 @@ Public Class WiaScaner
         ' Passing True creates the native object immediately, so failures surface here as
         ' exceptions. The handler must be attached before any scan so that pages and progress
         ' reach OnScan.
+        If Not m_helper Is Nothing Then m_helper.Dispose()
         m_helper = New WiaHelper(True, m_parent, m_log)
         AddHandler m_helper.ScanerMsg, AddressOf OnScan
     End Sub

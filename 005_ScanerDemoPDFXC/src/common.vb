@@ -27,7 +27,7 @@ Public Class Common
             Catch
                 txtBox.Clear()
                 If txtBox.MaxLength < s.Length Then
-                    s.Remove(txtBox.MaxLength - 2, s.Length - txtBox.MaxLength)
+                    s = s.Remove(txtBox.MaxLength - 2, s.Length - txtBox.MaxLength)
                     txtBox.AppendText(s & System.Environment.NewLine)
                 End If
             End Try

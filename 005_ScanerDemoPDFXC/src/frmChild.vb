@@ -22,6 +22,8 @@ Partial Public Class frmChild
 
 	<DllImport("gdi32")> Public Shared Function SelectObject(ByVal hdc As Integer, ByVal obj As Integer) As Integer
 	End Function
+	<DllImport("gdi32")> Public Shared Function DeleteObject(ByVal obj As Integer) As Integer
+	End Function
 
 	Public Shared Function IS_DS_SUCCESSFUL(ByVal x As Integer) As Boolean
 		' A set sign bit marks a failure code, as with HRESULT.
@@ -161,6 +163,7 @@ Partial Public Class frmChild
 			hr = PXC_AddPage(pdf, I2L(8.5), I2L(11), page)
 			If IS_DS_FAILED(hr) Then
 				ErrorBox(Me, "Can't create page object!")
+				PXC_ReleaseDocument(pdf)
 				Return False
 			End If
 
@@ -177,10 +180,12 @@ Partial Public Class frmChild
 			If IS_DS_FAILED(hr) Then
 				' Put the old bitmap back before deleting the DC, then release the window DC.
 				SelectObject(memdc, oldBm)
+				DeleteObject(bm)
 				DeleteDC(memdc)
 				ReleaseDC(pictureBox.Handle.ToInt32, hdc)
 
 				ErrorBox(Me, "Can't add image!")
+				PXC_ReleaseDocument(pdf)
 				Return False
 			End If
 
@@ -190,14 +195,16 @@ Partial Public Class frmChild
 			hr = PXC_PlaceImage(page, Image, 0, EymageHeigth, EymageWidth, EymageHeigth)
 
 			hr = PXC_WriteDocumentA(pdf, filename)
+			If IS_DS_FAILED(hr) Then ErrorBox(Me, "Can't write pdf file!")
 
 			SelectObject(memdc, oldBm)
+			DeleteObject(bm)
 			DeleteDC(memdc)
 			ReleaseDC(pictureBox.Handle.ToInt32, hdc)
 
-			hr = PXC_ReleaseDocument(pdf)
+			PXC_ReleaseDocument(pdf)
 
-			Return True
+			Return IS_DS_SUCCESSFUL(hr)
 		End If
 	End Function
 

@@ -135,13 +135,13 @@ Public Partial Class frmScanOpt
       Dim MinVal, MaxVal, CurrentVal, DefaultVal As Single
       Try
          m_helper.GetXResolutionInfo(DefaultVal, CurrentVal, MinVal, MaxVal)
-         txtXRes.Text = MinVal.ToString
+         txtXRes.Text = CurrentVal.ToString
       Catch ex As Exception
          
       End Try
       Try
          m_helper.GetYResolutionInfo(DefaultVal, CurrentVal, MinVal, MaxVal)
-         txtYRes.Text = MinVal.ToString
+         txtYRes.Text = CurrentVal.ToString
       Catch ex As Exception
 
       End Try

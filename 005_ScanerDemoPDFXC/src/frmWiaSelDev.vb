@@ -34,8 +34,8 @@ Public Class frmWiaSelDev
             End If
 
             m_helper.GetAllDevices(numDevices, m_pInfo)
-            For Each info As WIA_Def.WIA_Device_Information In m_pInfo
-                If Not info.DeviceDecsription Is Nothing Then cmbDevID.Items.Add(info.DeviceDecsription)
+            For i As Integer = 0 To numDevices - 1
+                cmbDevID.Items.Add(m_pInfo(i).DeviceDecsription & "")
             Next
 
             ' Item 0 must exist here; ShowData(0) fills the fields for it.

@@ -306,10 +306,14 @@ Public Class PXCp_Error
         Return code < 0
     End Function
 
-    Public Shared Sub ShowDSErrorString(ByVal owner As Form, ByVal code As Integer)
+    Public Shared Function GetDSErrorString(ByVal code As Integer) As String
         Dim buf As New System.Text.StringBuilder(512)
         XCPro40_Defs.PXCp_Err_FormatErrorCode(code, buf, buf.Capacity)
-        MessageBox.Show(owner, buf.ToString(), owner.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Return buf.ToString()
+    End Function
+
+    Public Shared Sub ShowDSErrorString(ByVal owner As Form, ByVal code As Integer)
+        MessageBox.Show(owner, GetDSErrorString(code), owner.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 End Class

@@ -31,6 +31,7 @@ Public Class frmCopyPage
 
                 Dim nResult As Integer = PXCp_Init(m_pdf, g_RegKey, g_DevCode)
                 nResult = PXCp_ReadDocumentW(m_pdf, strPath, 0)
+                If PXCp_Error.IS_DS_FAILED(nResult) Then Throw New Exception(PXCp_Error.GetDSErrorString(nResult))
                 nResult = PXCp_GetPagesCount(m_pdf, m_PagesCount)
 
                 txtPages.Text = Convert.ToString(m_PagesCount)
@@ -134,9 +135,15 @@ Public Class frmCopyPage
         nResult = PXCp_InsertPagesTo(m_pdf, pdf_Input, StructPageRange, 1, 0)
 
         ' Save modified file
-        nResult = PXCp_WriteDocumentW(pdf_Input, m_strToOutput, _
+        If PXCp_Error.IS_DS_SUCCESSFUL(nResult) Then nResult = PXCp_WriteDocumentW(pdf_Input, m_strToOutput, _
                 PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+        If PXCp_Error.IS_DS_FAILED(nResult) Then
+            PXCp_Error.ShowDSErrorString(Me, nResult)
+            DialogResult = DialogResult.Cancel
+        End If
 
+        PXCp_Delete(pdf_Input)
+        PXCp_Delete(m_pdf)
         m_pdf = 0
     End Sub
 

@@ -33,6 +33,7 @@ Public Class frmCropPage
                 Dim res As Integer = PXCp_Init(m_pdf, g_RegKey, g_DevCode)
 
                 res = PXCp_ReadDocumentW(m_pdf, strFile, 0)
+                If PXCp_Error.IS_DS_FAILED(res) Then Throw New Exception(PXCp_Error.GetDSErrorString(res))
                 res = PXCp_GetPagesCount(m_pdf, m_PagesCount)
 
                 txtPages.Text = m_PagesCount.ToString()
@@ -111,15 +112,26 @@ Public Class frmCropPage
             Return
         End If
         Dim pageBox As New PXC_RectF()
-        pageBox.left = Convert.ToDouble(txtLeft.Text)
-        pageBox.top = Convert.ToDouble(txtTop.Text)
-        pageBox.right = Convert.ToDouble(txtRight.Text)
-        pageBox.bottom = Convert.ToDouble(txtBottom.Text)
+        Try
+            pageBox.left = Convert.ToDouble(txtLeft.Text)
+            pageBox.top = Convert.ToDouble(txtTop.Text)
+            pageBox.right = Convert.ToDouble(txtRight.Text)
+            pageBox.bottom = Convert.ToDouble(txtBottom.Text)
+        Catch ex As FormatException
+            MessageBox.Show(Me, ex.Message, Me.Text)
+            DialogResult = DialogResult.None
+            Return
+        End Try
 
         Dim res As Integer = PXCp_PageSetBox(m_pdf, PageNumber, PXC_PageBox.PB_CropBox, pageBox)
 
-        res = PXCp_WriteDocumentW(m_pdf, m_strToOutput, PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+        If PXCp_Error.IS_DS_SUCCESSFUL(res) Then res = PXCp_WriteDocumentW(m_pdf, m_strToOutput, PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+        If PXCp_Error.IS_DS_FAILED(res) Then
+            PXCp_Error.ShowDSErrorString(Me, res)
+            DialogResult = DialogResult.Cancel
+        End If
 
+        PXCp_Delete(m_pdf)
         m_pdf = 0
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -76,9 +76,10 @@ Public Class frmExtractImages
                 End If
                 m_FileSize = GetFileSize(m_strFileName)
                 Dim res As Integer
-                ' Return codes are not checked. Only exceptions reach OnError.
+                ' A failed read is thrown, so it reaches OnError like any exception.
                 res = PXCp_Init(m_pdf, g_RegKey, g_DevCode)
                 res = PXCp_ReadDocumentW(m_pdf, m_strFileName, 0)
+                If PXCp_Error.IS_DS_FAILED(res) Then Throw New Exception(PXCp_Error.GetDSErrorString(res))
                 res = PXCp_GetPagesCount(m_pdf, m_PagesCount)
                 txtPages.Text = m_PagesCount.ToString
                 txtSize.Text = GetSeparatedString(m_FileSize.ToString)
@@ -159,7 +160,7 @@ Public Class frmExtractImages
         End If
 
         txtOutputPDF.Text = m_strToOutput
-        btnOK.Enabled = True
+        btnOK.Enabled = m_strToOutput <> ""
 
     End Sub
 
@@ -219,15 +220,19 @@ Public Class frmExtractImages
                     sio.CompressionMethod = 0
                     sio.CompressionLevel = 0
 
-                    ' With a fixed file name in multipage mode, appending makes each image a new
-                    ' page of that one file.
-                    If bMulti Then
+                    ' With a fixed file name in multipage mode, the first image replaces any older
+                    ' file and appending makes each later image a new page of that one file.
+                    If bMulti And ImgSaved > 0 Then
                         sio.bAppendToExisting = 1
                     Else
                         sio.bAppendToExisting = 0
                     End If
 
                     res = PXCp_SaveDocImageIntoFileW(m_pdf, img, txtOutputPDF.Text & "\\" & strToSavePrefix & ToSaveFile.ToString & m_strSaveFmtExt(SaveFMT), sio)
+                    If PXCp_Error.IS_DS_FAILED(res) Then
+                        PXCp_Error.ShowDSErrorString(Me, res)
+                        Return
+                    End If
 
                 Else
                     res = PXCp_GetDocImageAsXCPage(m_pdf, img, FirstImage)

@@ -50,6 +50,7 @@ Public Class frmExtractPages
                 res = XCPro40_Defs.PXCp_Init(m_pdf, XCPro40_Defs.g_RegKey, XCPro40_Defs.g_DevCode)
                 'Load the PDF file
                 res = XCPro40_Defs.PXCp_ReadDocumentW(m_pdf, CType(m_strFileName, String), 0)
+                If PXCp_Error.IS_DS_FAILED(res) Then Throw New Exception(PXCp_Error.GetDSErrorString(res))
                 'Get the number pages of the document
                 res = XCPro40_Defs.PXCp_GetPagesCount(m_pdf, m_PagesCount)
                 'Display the pages.
@@ -171,7 +172,7 @@ Public Class frmExtractPages
 
     ''' <summary>
     ''' Keeps only the digits, so "a1b2" gives 12 and a token without digits gives 0. A digit run
-    ''' beyond Int32 range makes Parse throw.
+    ''' beyond Int32 range gives Int32.MaxValue.
     ''' </summary>
     Private Function DoIntFilter(ByVal str As String) As Integer
         Dim len As Integer = str.Length
@@ -184,12 +185,12 @@ Public Class frmExtractPages
             End If
         Next
         If res = "" Then res = "0"
-        Return Int32.Parse(res)
+        Return CInt(Math.Min(Double.Parse(res), Int32.MaxValue))
     End Function
 
     ''' <summary>
-    ''' Pages above max_value are clamped to max_value. With 6 pages, "5-9" adds 5,6,6,6,6,6, and
-    ''' RemoveIdentity later merges the repeats.
+    ''' Pages above max_value are clamped to max_value, and pages below 1 are dropped. With 6 pages,
+    ''' "5-9" adds 5,6,6,6,6,6, and RemoveIdentity later merges the repeats.
     ''' </summary>
     Private Function GetPagesArray(ByVal strPages As String, ByVal max_value As Integer) As Integer()
         Dim lst As List(Of Integer) = New List(Of Integer)()
@@ -230,6 +231,7 @@ Public Class frmExtractPages
                 End If
             End If
         Next
+        lst.RemoveAll(Function(p) p < 1)
         lst.Sort()
         Return lst.ToArray()
     End Function
@@ -268,6 +270,10 @@ Public Class frmExtractPages
             Dim pdfInst As Integer
 
             arr = GetPagesArray(strPages, m_PagesCount)
+            If arr.Length = 0 Then
+                MessageBox.Show(Me, "Setup pages to extract", Me.Text)
+                Return
+            End If
             ' GetPagesArray returns a sorted list, so dropping adjacent duplicates is enough:
             ' "1,1-3" gives 1,1,2,3, which becomes 1,2,3. Pages are copied in ascending order, not
             ' in the order typed.
@@ -295,10 +301,15 @@ Public Class frmExtractPages
                                         arr.Length, _
                                         0)
 
-            res = XCPro40_Defs.PXCp_WriteDocumentW(pdfInst, _
+            If PXCp_Error.IS_DS_SUCCESSFUL(res) Then res = XCPro40_Defs.PXCp_WriteDocumentW(pdfInst, _
                                                 m_strToOutput, _
                                                 XCPro40_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, _
                                                 0)
+            XCPro40_Defs.PXCp_Delete(pdfInst)
+            If PXCp_Error.IS_DS_FAILED(res) Then
+                PXCp_Error.ShowDSErrorString(Me, res)
+                Return
+            End If
 
             ' The source instance is released here. With m_pdf set to 0, the Closing handler does
             ' not delete it a second time.

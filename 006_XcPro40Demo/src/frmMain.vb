@@ -163,11 +163,11 @@ Partial Public Class frmMain
 				result = frm.ShowDialog(Me)
 				outname = ""
 		End Select
+		frm.Dispose()
 
 		If result = DialogResult.OK Then
-			' A disabled chkRun keeps its Checked value, so cases 2, 5, 9 and 13 avoid opening a
-			' viewer only by leaving outname empty.
-			If chkRun.Checked And "" <> outname Then
+			' A disabled chkRun keeps its Checked value, so it counts only while enabled.
+			If chkRun.Enabled And chkRun.Checked And "" <> outname Then
 				ViewPdf(outname)
 			End If
 		End If
@@ -193,6 +193,7 @@ Partial Public Class frmMain
 		Dim about As frmAbout
 		about = New frmAbout()
 		about.ShowDialog(Me)
+		about.Dispose()
 	End Sub
 
 	Private Sub rdoTextExtract_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoTextExtract.CheckedChanged

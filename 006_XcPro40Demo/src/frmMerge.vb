@@ -60,6 +60,10 @@ Public Class frmMerge
                 ilRes = 0
                 ilRes = XCPro40_Defs.PXCp_Init(nDocHandle, XCPro40_Defs.g_RegKey, XCPro40_Defs.g_DevCode)
                 ilRes = XCPro40_Defs.PXCp_ReadDocumentW(nDocHandle, strFileName, 0)
+                If PXCp_Error.IS_DS_FAILED(ilRes) Then
+                    XCPro40_Defs.PXCp_Delete(nDocHandle)
+                    Throw New Exception(PXCp_Error.GetDSErrorString(ilRes))
+                End If
                 ilRes = XCPro40_Defs.PXCp_GetPagesCount(nDocHandle, PagesCount)
                 AddToList(strFileName, PagesCount)
                 ' EnableAll leaves OK alone; only choosing an output path turns it on.
@@ -134,6 +138,7 @@ Public Class frmMerge
 
             ilRes = XCPro40_Defs.PXCp_Init(nDocHandleInput, XCPro40_Defs.g_RegKey, XCPro40_Defs.g_DevCode)
             ilRes = XCPro40_Defs.PXCp_ReadDocumentW(nDocHandleInput, lstView.Items.Item(0).Text, 0)
+            If PXCp_Error.IS_DS_FAILED(ilRes) Then Throw New Exception(PXCp_Error.GetDSErrorString(ilRes))
 
             ' Item 0 is already open as the target, so the loop starts at 1 and appends each later
             ' file's pages in list order.
@@ -145,6 +150,10 @@ Public Class frmMerge
                 Dim strFileName As String
                 strFileName = lstView.Items.Item(idx).Text
                 ilRes = XCPro40_Defs.PXCp_ReadDocumentW(nDocHandleCurrent, strFileName, 0)
+                If PXCp_Error.IS_DS_FAILED(ilRes) Then
+                    XCPro40_Defs.PXCp_Delete(nDocHandleCurrent)
+                    Throw New Exception(PXCp_Error.GetDSErrorString(ilRes))
+                End If
 
                 'Copy each page
                 Dim pages(1) As XCPro40_Defs.PXCp_CopyPageRange
@@ -162,22 +171,28 @@ Public Class frmMerge
                 ilRes = XCPro40_Defs.PXCp_InsertPagesTo(nDocHandleCurrent, nDocHandleInput, pages, _
                         1, 0)
                 'Close current document
-                ilRes = XCPro40_Defs.PXCp_Delete(nDocHandleCurrent)
+                XCPro40_Defs.PXCp_Delete(nDocHandleCurrent)
+                If PXCp_Error.IS_DS_FAILED(ilRes) Then Throw New Exception(PXCp_Error.GetDSErrorString(ilRes))
 
             Next
 
             'Save
             ilRes = XCPro40_Defs.PXCp_WriteDocumentW(nDocHandleInput, m_strToOutput, _
                         XCPro40_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+            If PXCp_Error.IS_DS_FAILED(ilRes) Then Throw New Exception(PXCp_Error.GetDSErrorString(ilRes))
 
         Catch Ex As Exception
 
             MessageBox.Show(Ex.Message, "PDF Toolbox", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ' A failed merge closes the dialog without OK.
+            Me.DialogResult = DialogResult.Cancel
+            Return
 
+        Finally
+            XCPro40_Defs.PXCp_Delete(nDocHandleInput)
         End Try
 
         Me.DialogResult = DialogResult.OK
-        ' This also runs after the Catch, so the dialog closes with OK even when the merge threw.
         Me.Close()
 
     End Sub

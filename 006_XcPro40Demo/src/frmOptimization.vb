@@ -44,6 +44,10 @@ Public Class frmOptimization
 
                 'read document
                 pcode = PXCp_ReadDocumentW(hDoc, strFull, 0)
+                If PXCp_Error.IS_DS_FAILED(pcode) Then
+                    PXCp_Delete(hDoc)
+                    Throw New Exception(PXCp_Error.GetDSErrorString(pcode))
+                End If
 
                 'get document pages count
                 pcode = PXCp_GetPagesCount(hDoc, PagesCount)
@@ -163,6 +167,10 @@ Public Class frmOptimization
 
                 'read document
                 pcode = PXCp_ReadDocumentW(docHANDLE, lstView.Items.Item(i).Text, 0)
+                If PXCp_Error.IS_DS_FAILED(pcode) Then
+                    PXCp_Delete(docHANDLE)
+                    Throw New Exception(PXCp_Error.GetDSErrorString(pcode))
+                End If
 
                 'Remove duplicate named destinations and embedded fonts
                 pcode = PXCp_OptimizeFonts(docHANDLE, 0)
@@ -178,6 +186,7 @@ Public Class frmOptimization
 
                 'delete docHANDLE handle
                 PXCp_Delete(docHANDLE)
+                If PXCp_Error.IS_DS_FAILED(pcode) Then Throw New Exception(PXCp_Error.GetDSErrorString(pcode))
 
                 ' Measured after the write, so it shows the size this run produced.
                 FileSize = GetFileSize(lstView.Items.Item(i).Text)

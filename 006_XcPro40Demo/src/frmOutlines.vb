@@ -53,6 +53,7 @@ Public Class frmOutlines
                 Dim m_rc As Integer
                 m_rc = XCPro40_Defs.PXCp_Init(m_pdf, XCPro40_Defs.g_RegKey, XCPro40_Defs.g_DevCode)
                 m_rc = XCPro40_Defs.PXCp_ReadDocumentW(m_pdf, m_strFileName, 0)
+                If PXCp_Error.IS_DS_FAILED(m_rc) Then Throw New Exception(PXCp_Error.GetDSErrorString(m_rc))
                 m_rc = XCPro40_Defs.PXCp_GetPagesCount(m_pdf, m_PagesCount)
 
                 ' The tree is rebuilt from scratch for each opened file.
@@ -97,10 +98,12 @@ Public Class frmOutlines
 
             rc = XCPro40_Defs.PXCp_BMGetItemInfo(m_pdf, bmHandle, BMInfo)
             If PXCp_Error.IS_DS_FAILED(rc) Then
+                Marshal.FreeHGlobal(BMInfo.TitleW)
                 Return Nothing
             End If
 
             tmpTitleBuffW = Marshal.PtrToStringUni(BMInfo.TitleW)
+            Marshal.FreeHGlobal(BMInfo.TitleW)
 
             If (NodeParent Is Nothing) Then
                 m_treeNode = treeView.Nodes.Add(tmpTitleBuffW)
@@ -185,6 +188,10 @@ Public Class frmOutlines
                 If dest.LengthOfURL <> 0 Then
                     Marshal.FreeHGlobal(info.Destination.URL)
                 End If
+                If PXCp_Error.IS_DS_FAILED(rc) Then
+                    PXCp_Error.ShowDSErrorString(Me, rc)
+                    Return
+                End If
                 Dim node As TreeNode = treeNode.Nodes.Add(dlg.m_sTitle)
                 node.Tag = newhandle
             End If
@@ -223,6 +230,7 @@ Public Class frmOutlines
                 BMInfo.TitleW = Marshal.StringToHGlobalUni(tmpTitleBuffW)
                 rc = XCPro40_Defs.PXCp_BMGetItemInfo(m_pdf, CInt(treeNode.Tag), BMInfo)
                 tmpTitleBuffW = Marshal.PtrToStringUni(BMInfo.TitleW)
+                Marshal.FreeHGlobal(BMInfo.TitleW)
             End If
 
             Dim dlg As New frmAddOutline(True, m_PagesCount)
@@ -319,7 +327,12 @@ Public Class frmOutlines
                     m_strToOutput, _
                     XCPro40_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, _
                     0)
-        ' Zeroing the handle makes frmOutlines_Closed skip PXCp_Delete.
+        If PXCp_Error.IS_DS_FAILED(m_rc) Then
+            PXCp_Error.ShowDSErrorString(Me, m_rc)
+            Return
+        End If
+        ' The document is released here, and the zeroed handle makes frmOutlines_Closed skip it.
+        XCPro40_Defs.PXCp_Delete(m_pdf)
         m_pdf = 0
         DialogResult = DialogResult.OK
     End Sub

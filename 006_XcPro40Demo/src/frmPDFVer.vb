@@ -83,6 +83,7 @@ Public Class frmPDFVer
 
                 'load the doc
                 rv = XCPro40_Defs.PXCp_ReadDocumentW(m_pdf, strInput, 0)
+                If PXCp_Error.IS_DS_FAILED(rv) Then Throw New Exception(PXCp_Error.GetDSErrorString(rv))
 
                 XCPro40_Defs.PXCp_GetSpecVersion(m_pdf, m_CurVer)
 
@@ -141,8 +142,13 @@ Public Class frmPDFVer
 
         'set the version of the doc
         Dim rv As Integer = XCPro40_Defs.PXCp_SetSpecVersion(m_pdf, m_iVers(ind))
-        rv = XCPro40_Defs.PXCp_WriteDocumentW(m_pdf, m_strToOutput, _
+        If PXCp_Error.IS_DS_SUCCESSFUL(rv) Then rv = XCPro40_Defs.PXCp_WriteDocumentW(m_pdf, m_strToOutput, _
             XCPro40_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+        If PXCp_Error.IS_DS_FAILED(rv) Then
+            PXCp_Error.ShowDSErrorString(Me, rv)
+            DialogResult = DialogResult.Cancel
+        End If
+        XCPro40_Defs.PXCp_Delete(m_pdf)
         m_pdf = 0
     End Sub
 

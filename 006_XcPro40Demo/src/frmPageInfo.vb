@@ -35,6 +35,7 @@ Public Class frmPageInfo
                 err = XCPro40_Defs.PXCp_Init(m_pdf, XCPro40_Defs.g_RegKey, XCPro40_Defs.g_DevCode)
 
                 err = XCPro40_Defs.PXCp_ReadDocumentW(m_pdf, m_strFileName, 0)
+                If PXCp_Error.IS_DS_FAILED(err) Then Throw New Exception(PXCp_Error.GetDSErrorString(err))
                 err = XCPro40_Defs.PXCp_GetPagesCount(m_pdf, m_PagesCount)
 
                 udPageNum.Minimum = 1

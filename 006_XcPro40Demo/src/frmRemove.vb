@@ -19,6 +19,7 @@ Public Class frmRemove
                 End If
                 Dim hr As Integer = PXCp_Init(m_pdf, g_RegKey, g_DevCode)
                 hr = PXCp_ReadDocumentW(m_pdf, strInputPDF, 0)
+                If PXCp_Error.IS_DS_FAILED(hr) Then Throw New Exception(PXCp_Error.GetDSErrorString(hr))
                 hr = PXCp_GetPagesCount(m_pdf, m_PagesCount)
                 Me.txtPages.Text = m_PagesCount.ToString()
                 ' Limit the spinner to the new page count and restart at the first page.
@@ -79,7 +80,12 @@ Public Class frmRemove
             Dim PageNo As Integer = Me.udPage.Value - 1
             Dim hr As Integer
             hr = PXCp_RemovePage(m_pdf, PageNo)
-            hr = PXCp_WriteDocumentW(m_pdf, m_strToOutput, PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+            If PXCp_Error.IS_DS_SUCCESSFUL(hr) Then hr = PXCp_WriteDocumentW(m_pdf, m_strToOutput, PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+            If PXCp_Error.IS_DS_FAILED(hr) Then
+                PXCp_Error.ShowDSErrorString(Me, hr)
+                DialogResult = DialogResult.Cancel
+            End If
+            PXCp_Delete(m_pdf)
             m_pdf = 0
         End If
     End Sub

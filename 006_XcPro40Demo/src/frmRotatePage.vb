@@ -50,6 +50,7 @@ Public Class frmRotatePage
                 rc = PXCp_Init(m_pdf, g_RegKey, g_DevCode)
 
                 rc = PXCp_ReadDocumentW(m_pdf, m_strFileName, 0)
+                If PXCp_Error.IS_DS_FAILED(rc) Then Throw New Exception(PXCp_Error.GetDSErrorString(rc))
 
                 rc = PXCp_GetPagesCount(m_pdf, m_PagesCount)
 
@@ -111,7 +112,12 @@ Public Class frmRotatePage
         Dim rc As Int32
         rc = PXCp_PageSetRotate(m_pdf, iPage, iAngle)
         ' Overwrite replaces any existing file at the chosen path.
-        rc = PXCp_WriteDocumentW(m_pdf, m_strToOutput, PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+        If PXCp_Error.IS_DS_SUCCESSFUL(rc) Then rc = PXCp_WriteDocumentW(m_pdf, m_strToOutput, PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+        If PXCp_Error.IS_DS_FAILED(rc) Then
+            PXCp_Error.ShowDSErrorString(Me, rc)
+            Me.DialogResult = DialogResult.Cancel
+            Return
+        End If
 
         Me.DialogResult = DialogResult.OK
         Me.Close()

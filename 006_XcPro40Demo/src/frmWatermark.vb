@@ -39,6 +39,7 @@ Public Class frmWatermark
 
                 retVal = PXCp_Init(m_pdf, g_RegKey, g_DevCode)
                 retVal = PXCp_ReadDocumentW(m_pdf, m_strFileName, 0)
+                If PXCp_Error.IS_DS_FAILED(retVal) Then Throw New Exception(PXCp_Error.GetDSErrorString(retVal))
                 retVal = PXCp_GetPagesCount(m_pdf, m_PagesCount)
                 txtPagesCount.Text = m_PagesCount.ToString
 
@@ -272,10 +273,9 @@ Public Class frmWatermark
                         placePgNum = m_PagesCount
                     End If
 
-                    ' For image watermarks, this replaces the All/Even/Odd choice set above with
-                    ' the zero-based page index. Page 3 becomes 2.
-                    structWaterMark.m_PlaceType = CType(placePgNum - 1, PXC_WaterPlaceType)
-                    structWaterMark.m_ImagePageNumber = 0
+                    ' The image's page is zero-based: page 3 becomes 2. The All/Even/Odd choice set
+                    ' above stays.
+                    structWaterMark.m_ImagePageNumber = placePgNum - 1
                     Dim wmWidth As Integer = Convert.ToInt32(txtWidth.Text)
                     Dim wmHeight As Integer = Convert.ToInt32(txtHeight.Text)
 
@@ -297,16 +297,17 @@ Public Class frmWatermark
                 retVal = PXCp_AddWatermark(m_pdf, structWaterMark)
 
                 ' save result
-                retVal = PXCp_WriteDocumentW(m_pdf, m_strToOutput, PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+                If PXCp_Error.IS_DS_SUCCESSFUL(retVal) Then retVal = PXCp_WriteDocumentW(m_pdf, m_strToOutput, PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
+                If PXCp_Error.IS_DS_FAILED(retVal) Then Throw New Exception(PXCp_Error.GetDSErrorString(retVal))
                 ' Zero marks the handle as gone, matching the check made when an input file is
                 ' chosen.
+                PXCp_Delete(m_pdf)
                 m_pdf = 0
                 Me.Close()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "PDF Toolbox", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
             End Try
-            ' This runs after the Try block, so it also runs after an error message has been
-            ' shown.
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
@@ -366,5 +367,12 @@ Public Class frmWatermark
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Close()
+    End Sub
+
+    Private Sub frmWatermark_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If m_pdf <> 0 Then
+            PXCp_Delete(m_pdf)
+            m_pdf = 0
+        End If
     End Sub
 End Class

@@ -36,6 +36,16 @@ int CreateDIBitmap(int hdc, const uint8_t *lpbmih, int init, const uint8_t *bits
 	return i + 1;
 }
 
+int DeleteObject(int obj)
+{
+	bitmap_t *b = obj > 0 && obj <= MAX_BITMAPS ? &bitmaps[obj - 1] : NULL;
+	if (!b || !b->header) return 0;
+	free(b->header);
+	free(b->bits);
+	memset(b, 0, sizeof *b);
+	return 1;
+}
+
 /* With no bits buffer, fills bmi with the header and colour table; else copies the rows. */
 int GetDIBits(int hdc, int hbm, unsigned start, unsigned lines, void *bits, void *bmi, unsigned usage)
 {

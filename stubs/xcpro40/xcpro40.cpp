@@ -810,7 +810,8 @@ EXPORT int PXCp_AddWatermark(int pdf, const Watermark *w)
 				" Tf " + std::to_string(w->m_Mode) + " Tr " + num(-width / 2) + " " + num(-w->m_FontSize / 3.0) + " Td " +
 				QPDFObjectHandle::newString(text).unparse() + " Tj ET";
 		} else {
-			Magick::Image img(fixed(w->m_FileName, 260));
+			/* The image's page (frame) m_ImagePageNumber, counted from 0. */
+			Magick::Image img(fixed(w->m_FileName, 260) + "[" + std::to_string(w->m_ImagePageNumber) + "]");
 			double iw = w->m_Width, ih = w->m_Height;
 			if (w->m_bKeepAspect) {
 				double k = std::min(iw / img.columns(), ih / img.rows());

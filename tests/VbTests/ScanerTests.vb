@@ -7,8 +7,8 @@ Public Class ScanerTests
     End Sub
 
     ''' <summary>Clicks a menu item whose job opens a dialog, and answers the dialog.</summary>
-    Private Shared Function MenuAnswering(ByVal form As Form, ByVal item As String, ByVal answer As Action(Of Form)) As List(Of String)
-        Return Ui.Answer(Sub() Menu(form, item), answer)
+    Private Shared Function MenuAnswering(ByVal form As Form, ByVal item As String, ByVal ParamArray answers As Action(Of Form)()) As List(Of String)
+        Return Ui.Answer(Sub() Menu(form, item), answers)
     End Function
 
     Private Shared Function Page(ByVal main As frmMain) As Bitmap
@@ -32,7 +32,9 @@ Public Class ScanerTests
             ' Upright: the colour band lies just below the middle.
             Assert.NotEqual(Color.White.ToArgb(), Page(main).GetPixel(425, 570).ToArgb())
             main.MdiChildren(0).Activate()
-            Dim shown = MenuAnswering(main, "mnuFile_Save", Ui.File(pdf))
+            Dim shown = MenuAnswering(main, "mnuFile_Save", Ui.File(Path.Combine(pdf, "missing", "scan.pdf")), Ui.Ok)
+            Assert.Equal({"Can't write pdf file!"}, shown)
+            shown = MenuAnswering(main, "mnuFile_Save", Ui.File(pdf))
             Assert.Empty(shown)
         End Using
         Assert.Matches("\n +1 +0 image +850 +1100 +rgb ", Pdfs.Run("pdfimages", "-list " & pdf))
@@ -45,6 +47,10 @@ Public Class ScanerTests
             main.Show()
             Dim shown = MenuAnswering(main, "mnuWia_DoTrans", Ui.Ok)
             Assert.Equal({"You must create WIA object before using"}, shown)
+            ' With the object but no device selected, the transfer fails.
+            Menu(main, "mnuWia_CreateObj")
+            shown = MenuAnswering(main, "mnuWia_DoTrans", Ui.Ok)
+            Assert.Equal({"Can't do transfer"}, shown)
         End Using
     End Sub
 
@@ -65,6 +71,8 @@ Public Class ScanerTests
             OpenSecondSource(main)
             MenuAnswering(main, "mnuTwain_ScanOpt", Sub(dlg)
                                                         Assert.Equal("300", Ui.Get(Of TextBox)(dlg, "txtXOpticalRes").Text)
+                                                        Assert.Equal("100", Ui.Get(Of TextBox)(dlg, "txtXRes").Text)
+                                                        Assert.Equal("100", Ui.Get(Of TextBox)(dlg, "txtYRes").Text)
                                                         Ui.Get(Of TextBox)(dlg, "txtXRes").Text = "150"
                                                         Ui.Click(dlg, "btnSetXRes")
                                                         Ui.Get(Of TextBox)(dlg, "txtYRes").Text = "150"

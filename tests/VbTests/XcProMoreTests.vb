@@ -7,9 +7,8 @@ Public Class XcProMoreTests
         Ui.Answer(Sub() Ui.Click(form, button), Ui.File(file))
     End Sub
 
-    ''' <summary>Extracts the images of the two-image PDF into a new folder; returns the folder.</summary>
-    Private Shared Function Extract(ByVal format As String, ByVal multipage As Boolean, ByVal secondEngine As Boolean) As String
-        Dim folder As String = Server.TempFolder()
+    ''' <summary>Extracts the images of the two-image PDF into folder; returns the messages shown.</summary>
+    Private Shared Function Extract(ByVal format As String, ByVal multipage As Boolean, ByVal secondEngine As Boolean, ByVal folder As String) As List(Of String)
         Environment.SetEnvironmentVariable("SHELL_PICK_FOLDER", folder)
         Using dlg As New frmExtractImages()
             dlg.Show()
@@ -18,17 +17,16 @@ Public Class XcProMoreTests
             Ui.Get(Of ComboBox)(dlg, "cmbFmtSave").SelectedItem = Ui.Get(Of ComboBox)(dlg, "cmbFmtSave").Items.Cast(Of String)().First(Function(f) f.StartsWith(format))
             Ui.Get(Of CheckBox)(dlg, "chkMultypage").Checked = multipage
             Ui.Get(Of RadioButton)(dlg, If(secondEngine, "optSaveImgX", "optSavePro")).Checked = True
-            Dim shown = Ui.Answer(Sub() Ui.Click(dlg, "btnOK"), Ui.Ok)
-            Assert.Equal({"2 file(s) extracted"}, shown)
+            Return Ui.Answer(Sub() Ui.Click(dlg, "btnOK"), Ui.Ok)
         End Using
-        Return folder
     End Function
 
     <Theory>
     <InlineData(False)>
     <InlineData(True)>
     Public Sub ImagesAreSavedOneFileEach(ByVal secondEngine As Boolean)
-        Dim folder As String = Extract("PNG", False, secondEngine)
+        Dim folder As String = Server.TempFolder()
+        Assert.Equal({"2 file(s) extracted"}, Extract("PNG", False, secondEngine, folder))
         Assert.Equal("40x30", Pdfs.Run("identify", "-format %wx%h " & Path.Combine(folder, "IMG1.png")))
         Assert.Equal("20x10", Pdfs.Run("identify", "-format %wx%h " & Path.Combine(folder, "IMG2.png")))
     End Sub
@@ -37,9 +35,19 @@ Public Class XcProMoreTests
     <InlineData(False)>
     <InlineData(True)>
     Public Sub ImagesAreSavedAsPagesOfOneTiff(ByVal secondEngine As Boolean)
-        Dim folder As String = Extract("TIF", True, secondEngine)
+        Dim folder As String = Server.TempFolder()
+        ' A second run replaces the file of the first.
+        Assert.Equal({"2 file(s) extracted"}, Extract("TIF", True, secondEngine, folder))
+        Assert.Equal({"2 file(s) extracted"}, Extract("TIF", True, secondEngine, folder))
         Assert.Equal({Path.Combine(folder, "IMG1.tif")}, Directory.GetFiles(folder))
         Assert.Equal("40x30;20x10;", Pdfs.Run("identify", "-format %wx%h; " & Path.Combine(folder, "IMG1.tif")))
+    End Sub
+
+    <Fact>
+    Public Sub ImagesThatCannotBeSavedAreNotCounted()
+        Dim shown = Extract("PNG", False, False, Path.Combine(Server.TempFolder(), "missing"))
+        Assert.Single(shown)
+        Assert.DoesNotContain("extracted", shown(0))
     End Sub
 
     <Fact>
@@ -118,17 +126,18 @@ Public Class XcProMoreTests
     End Sub
 
     <Fact>
-    Public Sub ImageWatermarkGoesOnItsPage()
+    Public Sub ImageWatermarkGoesOnEvenPagesFromItsPage()
         Dim out As String = Path.Combine(Server.TempFolder(), "out.pdf")
-        Dim image As String = Path.Combine(Server.TempFolder(), "mark.png")
-        Pdfs.Run("convert", "-size 60x40 xc:green " & image)
+        Dim image As String = Path.Combine(Server.TempFolder(), "mark.tif")
+        Pdfs.Run("convert", "-size 60x40 xc:green -size 30x20 xc:red " & image)
         Watermark(out, Sub(dlg)
                            Ui.Get(Of RadioButton)(dlg, "rdoImage").Checked = True
                            Pick(dlg, "btnImageFile", image)
                            Ui.Get(Of NumericUpDown)(dlg, "udPageNum").Value = 2
+                           Ui.Get(Of RadioButton)(dlg, "rdoEven").Checked = True
                        End Sub)
         Dim list As String = Pdfs.Run("pdfimages", "-list " & out)
-        Assert.Matches("\n +2 +0 image +60 +40 ", list)
+        Assert.Matches("\n +2 +0 image +30 +20 ", list)
         Assert.Equal(3, list.Split(ChrW(10)).Count(Function(l) l.Trim() <> ""))
     End Sub
 

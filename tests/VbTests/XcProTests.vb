@@ -166,6 +166,63 @@ Public Class XcProTests
         AssertPages(out, "a page 2", "a page 3")
     End Sub
 
+    ''' <summary>Opens the dialog modally, as frmMain does, and runs answer on it; returns how it closed.</summary>
+    Private Shared Function Modal(ByVal name As String, ByVal answer As Action(Of Form)) As DialogResult
+        Dim result As DialogResult
+        Using dlg As Form = CType(GetType(frmMerge).Assembly.CreateInstance("XcPro40Demo." & name), Form)
+            Ui.Answer(Sub() result = dlg.ShowDialog(), answer)
+        End Using
+        Return result
+    End Function
+
+    <Theory>
+    <InlineData("frmMerge", "btnSelect")>
+    <InlineData("frmOptimization", "btnSelect")>
+    <InlineData("frmExtractPages", "btnInputPDF")>
+    <InlineData("frmPageInfo", "btnInputPDF")>
+    <InlineData("frmRotatePage", "btnInputPDF")>
+    <InlineData("frmOutlines", "btnInputPDF")>
+    <InlineData("frmWatermark", "btnInputPDF")>
+    <InlineData("frmPDFVer", "btnInput")>
+    <InlineData("frmCropPage", "btnInputPDF")>
+    Public Sub DamagedInputIsRefused(ByVal name As String, ByVal button As String)
+        Dim damaged As String = Path.Combine(Server.TempFolder(), "damaged.pdf")
+        System.IO.File.WriteAllText(damaged, "not a PDF")
+        Dim shown As List(Of String) = Nothing
+        Modal(name, Sub(dlg)
+                        shown = Ui.Answer(Sub() Ui.Click(dlg, button), Ui.File(damaged), Ui.Ok)
+                        dlg.Close()
+                    End Sub)
+        Assert.Single(shown)
+    End Sub
+
+    <Theory>
+    <InlineData("frmMerge", "btnSelect", "btnOutputPDF")>
+    <InlineData("frmExtractPages", "btnInputPDF", "btnOutputPDF")>
+    <InlineData("frmRotatePage", "btnInputPDF", "btnOutputPDF")>
+    <InlineData("frmOutlines", "btnInputPDF", "btnOutputPDF")>
+    <InlineData("frmWatermark", "btnInputPDF", "btnOutputPDF")>
+    <InlineData("frmPDFVer", "btnInput", "btnOutput")>
+    <InlineData("frmCropPage", "btnInputPDF", "btnOutputPDF")>
+    <InlineData("frmCopyPage", "btnInputPDF", "btnOutputPDF")>
+    <InlineData("frmRemove", "btnInputPDF", "btnOutputPDF")>
+    Public Sub OutputThatCannotBeWrittenIsNotDone(ByVal name As String, ByVal input As String, ByVal output As String)
+        Dim file As String = Pdfs.Make("a.pdf", 612, 792, 612, 792)
+        Dim shown As List(Of String) = Nothing
+        Dim result As DialogResult = Modal(name, Sub(dlg)
+                                                     Pick(dlg, input, file)
+                                                     If name = "frmMerge" Then Pick(dlg, input, file)
+                                                     If name = "frmExtractPages" Then Ui.Get(Of TextBox)(dlg, "txtSelectedPage").Text = "1"
+                                                     If name = "frmWatermark" Then Ui.Get(Of TextBox)(dlg, "txtWaterText").Text = "DRAFT"
+                                                     If name = "frmPDFVer" Then Ui.Get(Of ComboBox)(dlg, "cmbNewVer").SelectedIndex = 0
+                                                     Pick(dlg, output, Path.Combine(Server.TempFolder(), "missing", "out.pdf"))
+                                                     shown = Ui.Answer(Sub() Ui.Click(dlg, "btnOK"), Ui.Ok)
+                                                     dlg.Close()
+                                                 End Sub)
+        Assert.Single(shown)
+        Assert.NotEqual(DialogResult.OK, result)
+    End Sub
+
     <Fact>
     Public Sub RemovePageLeavesTheOthers()
         Dim out As String = Output()
