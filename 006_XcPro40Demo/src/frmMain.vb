@@ -166,8 +166,9 @@ Partial Public Class frmMain
 		frm.Dispose()
 
 		If result = DialogResult.OK Then
-			' A disabled chkRun keeps its Checked value, so it counts only while enabled.
-			If chkRun.Enabled And chkRun.Checked And "" <> outname Then
+			' A disabled chkRun keeps its Checked value, so cases 2, 5, 9 and 13 avoid opening a
+			' viewer only by leaving outname empty.
+			If chkRun.Checked And "" <> outname Then
 				ViewPdf(outname)
 			End If
 		End If

@@ -7,7 +7,7 @@ namespace XCProDemo_aspnet
     {
         public void Dispose()
         {
-            if (m_PageInfo.m_pdf != 0)
+            if (m_PageInfo != null && m_PageInfo.m_pdf != 0)
             {
                 XCPro_Defs.PXCp_Delete(m_PageInfo.m_pdf);
                 m_PageInfo.m_pdf = 0;
@@ -25,7 +25,7 @@ namespace XCProDemo_aspnet
 
             if (m_Session != null)
             {
-                if (m_Session.Count == 0)
+                if (m_Session[this.ToString()] == null)
                 {
                     ThisPageInfo info = new ThisPageInfo();
                     m_Session.Add(this.ToString(), info);

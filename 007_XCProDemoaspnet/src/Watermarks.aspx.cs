@@ -162,6 +162,12 @@ namespace XCProDemo_aspnet
 				int pagesCount = 0;
 				int status = XCPro_Defs.PXCp_Init(out pdf, XCPro_Defs.g_RegKey, XCPro_Defs.g_DevCode);
 				status = XCPro_Defs.PXCp_ReadDocumentW(pdf, str, 0);
+				if (!PXCp_Error.IS_DS_SUCCESSFUL(status))
+				{
+					XCPro_Defs.PXCp_Delete(pdf);
+					common.DisplayRes(true, PXCp_Error.ShowDSErrorString(status), lblStatus);
+					return;
+				}
 				status = XCPro_Defs.PXCp_GetPagesCount(pdf, out pagesCount);
 				m_PagesCount = pagesCount;
 				txtPagesCnt.Text = m_PagesCount.ToString();
@@ -287,8 +293,7 @@ namespace XCProDemo_aspnet
 						int nPgNum = Convert.ToInt32(txtImagePageNumber.Text);
 						if (nPgNum > m_PagesCount)
 							nPgNum = m_PagesCount;
-						waterInfo.m_PlaceType = (XCPro_Defs.PXC_WaterPlaceType)(nPgNum - 1);
-						waterInfo.m_ImagePageNumber = 0;
+						waterInfo.m_ImagePageNumber = nPgNum - 1;
 						int nWidth = Convert.ToInt32(txtImageWidth.Text);
 						int nHeight = Convert.ToInt32(txtImageHeight.Text);
 						waterInfo.m_Width = nWidth;
@@ -305,9 +310,16 @@ namespace XCProDemo_aspnet
 					status = XCPro_Defs.PXCp_AddWatermark(m_PDF, ref waterInfo);
 
 					string strWorkDir = this.MapPath(Request.ApplicationPath+"/tmp/Result.pdf");
-					status = XCPro_Defs.PXCp_WriteDocumentW(m_PDF, strWorkDir, XCPro_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0);
+					if (PXCp_Error.IS_DS_SUCCESSFUL(status))
+						status = XCPro_Defs.PXCp_WriteDocumentW(m_PDF, strWorkDir, XCPro_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0);
 
+					XCPro_Defs.PXCp_Delete(m_PDF);
 					m_PDF = 0;
+					if (!PXCp_Error.IS_DS_SUCCESSFUL(status))
+					{
+						common.DisplayRes(true, PXCp_Error.ShowDSErrorString(status), lblStatus);
+						return;
+					}
 
 					string strReturn = this.Request.Url.AbsoluteUri.Replace("frmWatermarks.aspx", "tmp/Result.pdf");
 					Response.Redirect(strReturn);

@@ -47,7 +47,7 @@ namespace XCProDemo_aspnet
             // leading space is added.
             int i = len - len/3*3;
 
-		   for(; i < len; i = i + 3)
+		   for(; i < out1.Length; i = i + 3)
 		      if (i > 0)
 			  {
 			     out1 = out1.Insert (i, " ");

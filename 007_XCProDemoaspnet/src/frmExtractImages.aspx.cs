@@ -206,6 +206,12 @@ namespace XCProDemo_aspnet
         nRes = XCPro_Defs.PXCp_Init( out nDoc, 
           XCPro_Defs.g_RegKey, XCPro_Defs.g_DevCode );
         nRes = XCPro_Defs.PXCp_ReadDocumentW( nDoc,  strFileName, 0 );
+        if( !PXCp_Error.IS_DS_SUCCESSFUL(nRes) )
+        {
+          XCPro_Defs.PXCp_Delete( nDoc );
+          common.DisplayRes( true, PXCp_Error.ShowDSErrorString(nRes), lblStatus);
+          return;
+        }
 				int nPagesCount;
         nRes = XCPro_Defs.PXCp_GetPagesCount( nDoc, out nPagesCount );
         txtPagesCnt.Text = nPagesCount.ToString();
@@ -233,8 +239,12 @@ namespace XCProDemo_aspnet
 		{
 			int nRes;
 			// Get parameters for extract
-			int nFirstPage = (Convert.ToInt32( txtFrom.Text ));
-			int nLastPage = (Convert.ToInt32( txtTo.Text ));
+			int nFirstPage, nLastPage;
+			if( !int.TryParse( txtFrom.Text, out nFirstPage ) || !int.TryParse( txtTo.Text, out nLastPage ) )
+			{
+				common.DisplayRes( true, "Pages should be numbers", lblStatus );
+				return;
+			}
       int nImg = 1; // Global image index for multi file saving
 			string strImgPref = txtImgPref.Text;
 			if( strImgPref == "" ) strImgPref = "IMG";

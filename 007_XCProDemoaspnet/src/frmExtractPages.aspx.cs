@@ -128,14 +128,20 @@ namespace XCProDemo_aspnet
       // (maintaining the order)
       nRes = XCPro_Defs.PXCp_InsertPagesTo( m_PDF, nNewDoc, pRange, 1, 0 );
       // Write extracted data to disk
-      nRes = XCPro_Defs.PXCp_WriteDocumentW( nNewDoc, strResult, 
-        XCPro_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0 );
+      if( PXCp_Error.IS_DS_SUCCESSFUL(nRes) )
+        nRes = XCPro_Defs.PXCp_WriteDocumentW( nNewDoc, strResult, 
+          XCPro_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0 );
+      XCPro_Defs.PXCp_Delete( nNewDoc );
       // Redirect client to result
       strResult = Request.Url.AbsoluteUri.Replace(
         "frmExtractPages.aspx", "tmp/Result.pdf");
+      XCPro_Defs.PXCp_Delete( m_PDF );
       m_PDF = 0;
       if( !PXCp_Error.IS_DS_SUCCESSFUL(nRes) )
+      {
         common.DisplayRes( true, PXCp_Error.ShowDSErrorString(nRes), lblStatus);
+        return;
+      }
 			Response.Redirect(strResult);
 		}
 
@@ -159,6 +165,12 @@ namespace XCProDemo_aspnet
         int nRes = XCPro_Defs.PXCp_Init( out nDoc, 
           XCPro_Defs.g_RegKey, XCPro_Defs.g_DevCode );
         nRes = XCPro_Defs.PXCp_ReadDocumentW( nDoc, strFileName, 0 );
+        if( !PXCp_Error.IS_DS_SUCCESSFUL(nRes) )
+        {
+          XCPro_Defs.PXCp_Delete( nDoc );
+          common.DisplayRes( true, PXCp_Error.ShowDSErrorString(nRes), lblStatus);
+          return;
+        }
         nRes = XCPro_Defs.PXCp_GetPagesCount( nDoc, out nPagesCount );
         txtPagesCnt.Text = nPagesCount.ToString();
         txtFrom.Text = "1";

@@ -85,10 +85,15 @@ namespace XCProDemo_aspnet
       int nMainDoc;
       nRes = XCPro_Defs.PXCp_Init( out nMainDoc, XCPro_Defs.g_RegKey, XCPro_Defs.g_DevCode );
       nRes = XCPro_Defs.PXCp_ReadDocumentW( nMainDoc,  strFiles[0], 0 );
-			for( nFile=1; nFile<strFiles.Length; nFile++ )
+			for( nFile=1; PXCp_Error.IS_DS_SUCCESSFUL(nRes) && nFile<strFiles.Length; nFile++ )
 			{
         nRes = XCPro_Defs.PXCp_Init( out nDoc, XCPro_Defs.g_RegKey, XCPro_Defs.g_DevCode );
         nRes = XCPro_Defs.PXCp_ReadDocumentW( nDoc, strFiles[nFile], 0 );
+        if( !PXCp_Error.IS_DS_SUCCESSFUL(nRes) )
+        {
+          XCPro_Defs.PXCp_Delete( nDoc );
+          break;
+        }
 				XCPro_Defs.PXCp_CopyPageRange[] pRange = new XCPro_Defs.PXCp_CopyPageRange[1];
 				pRange[0].StartPage = 0;
         int nPagesCount; 
@@ -96,14 +101,19 @@ namespace XCProDemo_aspnet
 				pRange[0].EndPage = nPagesCount-1;
 				pRange[0].InsertBefore = -1;
         nRes = XCPro_Defs.PXCp_InsertPagesTo( nDoc, nMainDoc, pRange, 1, 0 );
-        nRes = XCPro_Defs.PXCp_Delete( nDoc );
+        XCPro_Defs.PXCp_Delete( nDoc );
 			}
-      nRes = XCPro_Defs.PXCp_WriteDocumentW( nMainDoc, strResult, 
-        XCPro_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0 );
+      if( PXCp_Error.IS_DS_SUCCESSFUL(nRes) )
+        nRes = XCPro_Defs.PXCp_WriteDocumentW( nMainDoc, strResult, 
+          XCPro_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0 );
+      XCPro_Defs.PXCp_Delete( nMainDoc );
 			string strURL = Request.Url.AbsoluteUri.Replace(
 				"frmMerge.aspx", "tmp/Result.pdf");
 			if( !PXCp_Error.IS_DS_SUCCESSFUL(nRes) )
+			{
 				common.DisplayRes( true, PXCp_Error.ShowDSErrorString(nRes), lblStatus);
+				return;
+			}
 			// Redirect client to result
 			Response.Redirect(strURL);
 		}

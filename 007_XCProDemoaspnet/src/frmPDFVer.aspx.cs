@@ -132,6 +132,12 @@ namespace XCProDemo_aspnet
         int nRes = XCPro_Defs.PXCp_Init( out nDoc, 
           XCPro_Defs.g_RegKey, XCPro_Defs.g_DevCode );
         nRes = XCPro_Defs.PXCp_ReadDocumentW( nDoc, strFileName, 0 );
+        if( !PXCp_Error.IS_DS_SUCCESSFUL(nRes) )
+        {
+          XCPro_Defs.PXCp_Delete( nDoc );
+          common.DisplayRes( true, PXCp_Error.ShowDSErrorString(nRes), lblStatus);
+          return;
+        }
         nRes = XCPro_Defs.PXCp_GetPagesCount( nDoc, out nPagesCount );
         m_PagesCount = nPagesCount;
         txtPagesCnt.Text = m_PagesCount.ToString();
@@ -180,6 +186,7 @@ namespace XCProDemo_aspnet
 				"/tmp/Result.pdf" );
       nRes = XCPro_Defs.PXCp_WriteDocumentW( m_PDF, strResult, 
         XCPro_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0 );
+      XCPro_Defs.PXCp_Delete( m_PDF );
       m_PDF = 0;
       if( PXCp_Error.IS_DS_SUCCESSFUL(nRes) )
         common.DisplayRes( false, "Succeed", lblStatus );

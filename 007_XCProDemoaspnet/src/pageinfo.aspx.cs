@@ -128,6 +128,12 @@ namespace XCProDemo_aspnet
 
 				int status = XCPro_Defs.PXCp_Init(out pdf, XCPro_Defs.g_RegKey, XCPro_Defs.g_DevCode);
 				status = XCPro_Defs.PXCp_ReadDocumentW(pdf, str, 0);
+				if (!PXCp_Error.IS_DS_SUCCESSFUL(status))
+				{
+					XCPro_Defs.PXCp_Delete(pdf);
+					common.DisplayRes(true, PXCp_Error.ShowDSErrorString(status), lblStatus);
+					return;
+				}
 
 				int pagesCount = 0;
 				status = XCPro_Defs.PXCp_GetPagesCount(pdf, out pagesCount);
@@ -173,7 +179,7 @@ namespace XCProDemo_aspnet
 			int wRotate = 0, status = 0;
 			int page = 0;
 
-			page = Convert.ToInt32(txtPageNum.Text);
+			int.TryParse(txtPageNum.Text, out page);
 			page--;
 
 			if (page < 0 || page >= m_PagesCount)

@@ -420,6 +420,8 @@ namespace XCPro40Demo
 					break;
 				}                                 
 			}
+			if (frm != null)
+				frm.Dispose();
 			// Disabling chkRun does not clear Checked, so the empty-string test, not chkRun, is
 			// what keeps the viewer from opening for the empty-output operations.
 			if((rest == DialogResult.OK) && chkRun.Checked && (str != ""))
@@ -516,6 +518,7 @@ namespace XCPro40Demo
 		{
 		    frmAbout frm = new frmAbout();
 			frm.ShowDialog(this);
+			frm.Dispose();
 		}
 
 		private void rdoTextExtract_CheckedChanged(object sender, System.EventArgs e)

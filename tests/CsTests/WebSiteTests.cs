@@ -109,17 +109,52 @@ namespace Tests
 		}
 
 		[Fact]
-		public void ImageWatermarkGoesOnItsPageOnly()
+		public void ImageWatermarkGoesOnEvenPagesFromItsPage()
 		{
-			string image = Path.Combine(Server.TempFolder(), "mark.png");
-			Pdfs.Run("convert", "-size 60x40 xc:green " + image);
+			string image = Path.Combine(Server.TempFolder(), "mark.tif");
+			Pdfs.Run("convert", "-size 60x40 xc:green -size 30x20 xc:red " + image);
 			Browser b = Open(6, Pdfs.Make("a.pdf", 612, 792, 612, 792, 612, 792));
 			b.Post(null, Map("rdoWaterType", "Image"));
 			b.Post("btnWaterImageAdd", null, Map("inpWaterImage", image));
-			b.Post("btnOK", Map("txtImagePageNumber", "2"));
+			b.Post("btnOK", Map("txtImagePageNumber", "2", "rdoWaterPlace", "Even"));
 			string list = Pdfs.Run("pdfimages", "-list " + b.Download());
-			Assert.Matches("\n +2 +0 image +60 +40 ", list);
+			Assert.Matches("\n +2 +0 image +30 +20 ", list);
 			Assert.Equal(3, list.Split('\n').Length - 1);
+		}
+
+		[Theory]
+		[InlineData(2)]
+		[InlineData(3)]
+		[InlineData(6)]
+		[InlineData(7)]
+		public void DamagedUploadIsRefused(int index)
+		{
+			string damaged = Path.Combine(Server.TempFolder(), "damaged.pdf");
+			File.WriteAllText(damaged, "not a PDF");
+			Browser b = Open(index, damaged);
+			Assert.Contains("color:Red", b.Html);
+		}
+
+		[Fact]
+		public void FailedOperationsShowTheErrorInsteadOfAResult()
+		{
+			Browser b = Open(0, null);
+			string damaged = Path.Combine(Server.TempFolder(), "damaged.pdf");
+			File.WriteAllText(damaged, "not a PDF");
+			b.Post("btnProcess", null, Map("somename", Pdfs.Make("a.pdf", 612, 792), "inpFile1", damaged));
+			Assert.Contains("color:Red", b.Html);
+
+			b = Open(2, Pdfs.Make("a.pdf", 612, 792, 612, 792));
+			b.Post("btnProcess", Map("txtFrom", "2", "txtTo", "5"));
+			Assert.Contains("color:Red", b.Html);
+
+			b = Open(3, Pdfs.TwoImages());
+			b.Post("btnProcess", Map("txtFrom", ""));
+			Assert.Contains("Pages should be numbers", b.Html);
+
+			b = Open(4, Pdfs.Make("a.pdf", 612, 792, 300, 400));
+			b.Post("btnPageNum", Map("txtPageNum", "x"));
+			Assert.Contains("Page number should be from 1 to 2 range", b.Html);
 		}
 
 		[Fact]
