@@ -81,6 +81,21 @@ Public Class XcProTests
     End Sub
 
     <Fact>
+    Public Sub ExtractPagesRefusesAnEmptyListAndSkipsPageZero()
+        Dim out As String = Output()
+        Using dlg As New frmExtractPages()
+            dlg.Show()
+            Pick(dlg, "btnInputPDF", Pdfs.Make("a.pdf", 612, 792, 612, 792, 612, 792))
+            Pick(dlg, "btnOutputPDF", out)
+            Ui.Get(Of TextBox)(dlg, "txtSelectedPage").Text = "3-2"
+            Assert.Equal({"Setup pages to extract"}, Ui.Answer(Sub() Ui.Click(dlg, "btnOK"), Ui.Ok))
+            Ui.Get(Of TextBox)(dlg, "txtSelectedPage").Text = "0,2"
+            Ui.Click(dlg, "btnOK")
+        End Using
+        AssertPages(out, "a page 2")
+    End Sub
+
+    <Fact>
     Public Sub PageInfoShowsBoxRotationAndInfo()
         Dim file As String = Pdfs.Make("a.pdf", 612, 792, 300, 400)
         Dim rotated As String = Output()
@@ -150,6 +165,22 @@ Public Class XcProTests
         Dim info As String = PdfInfo("-box -f 1 -l 2 " & out)
         Assert.Contains("Page 2 CropBox: 10.00 20.00 300.00 700.00", info)
         Assert.Contains("Page 1 CropBox: 0.00 0.00 612.00 792.00", info)
+    End Sub
+
+    <Fact>
+    Public Sub CropWithAnEmptyMarginSaysSo()
+        Dim out As String = Output()
+        Dim shown As List(Of String) = Nothing
+        Dim result As DialogResult = Modal("frmCropPage", Sub(dlg)
+                                                               Pick(dlg, "btnInputPDF", Pdfs.Make("a.pdf", 612, 792))
+                                                               Ui.Get(Of TextBox)(dlg, "txtLeft").Text = ""
+                                                               Pick(dlg, "btnOutputPDF", out)
+                                                               shown = Ui.Answer(Sub() Ui.Click(dlg, "btnOK"), Ui.Ok)
+                                                               dlg.Close()
+                                                           End Sub)
+        Assert.Single(shown)
+        Assert.NotEqual(DialogResult.OK, result)
+        Assert.False(System.IO.File.Exists(out))
     End Sub
 
     <Fact>
