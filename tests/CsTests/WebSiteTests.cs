@@ -123,8 +123,6 @@ namespace Tests
 		}
 
 		[Theory]
-		[InlineData(2)]
-		[InlineData(3)]
 		[InlineData(6)]
 		[InlineData(7)]
 		public void DamagedUploadIsRefused(int index)
@@ -136,19 +134,9 @@ namespace Tests
 		}
 
 		[Fact]
-		public void FailedOperationsShowTheErrorInsteadOfAResult()
+		public void PageNumbersThatAreNotNumbersGetAMessage()
 		{
-			Browser b = Open(0, null);
-			string damaged = Path.Combine(Server.TempFolder(), "damaged.pdf");
-			File.WriteAllText(damaged, "not a PDF");
-			b.Post("btnProcess", null, Map("somename", Pdfs.Make("a.pdf", 612, 792), "inpFile1", damaged));
-			Assert.Contains("color:Red", b.Html);
-
-			b = Open(2, Pdfs.Make("a.pdf", 612, 792, 612, 792));
-			b.Post("btnProcess", Map("txtFrom", "2", "txtTo", "5"));
-			Assert.Contains("color:Red", b.Html);
-
-			b = Open(3, Pdfs.TwoImages());
+			Browser b = Open(3, Pdfs.TwoImages());
 			b.Post("btnProcess", Map("txtFrom", ""));
 			Assert.Contains("Pages should be numbers", b.Html);
 

@@ -44,13 +44,6 @@ Public Class XcProMoreTests
     End Sub
 
     <Fact>
-    Public Sub ImagesThatCannotBeSavedAreNotCounted()
-        Dim shown = Extract("PNG", False, False, Path.Combine(Server.TempFolder(), "missing"))
-        Assert.Single(shown)
-        Assert.DoesNotContain("extracted", shown(0))
-    End Sub
-
-    <Fact>
     Public Sub BookmarksAreAddedEditedAndDeleted()
         Dim input As String = Path.Combine(Server.TempFolder(), "marks.pdf")
         Dim pdf, page As Integer

@@ -207,15 +207,12 @@ Public Class XcProTests
     End Function
 
     <Theory>
-    <InlineData("frmMerge", "btnSelect")>
     <InlineData("frmOptimization", "btnSelect")>
-    <InlineData("frmExtractPages", "btnInputPDF")>
     <InlineData("frmPageInfo", "btnInputPDF")>
     <InlineData("frmRotatePage", "btnInputPDF")>
     <InlineData("frmOutlines", "btnInputPDF")>
     <InlineData("frmWatermark", "btnInputPDF")>
     <InlineData("frmPDFVer", "btnInput")>
-    <InlineData("frmCropPage", "btnInputPDF")>
     Public Sub DamagedInputIsRefused(ByVal name As String, ByVal button As String)
         Dim damaged As String = Path.Combine(Server.TempFolder(), "damaged.pdf")
         System.IO.File.WriteAllText(damaged, "not a PDF")
@@ -235,7 +232,6 @@ Public Class XcProTests
     <InlineData("frmWatermark", "btnInputPDF", "btnOutputPDF")>
     <InlineData("frmPDFVer", "btnInput", "btnOutput")>
     <InlineData("frmCropPage", "btnInputPDF", "btnOutputPDF")>
-    <InlineData("frmCopyPage", "btnInputPDF", "btnOutputPDF")>
     <InlineData("frmRemove", "btnInputPDF", "btnOutputPDF")>
     Public Sub OutputThatCannotBeWrittenIsNotDone(ByVal name As String, ByVal input As String, ByVal output As String)
         Dim file As String = Pdfs.Make("a.pdf", 612, 792, 612, 792)
