@@ -1,17 +1,15 @@
 namespace PDFXC
 {
 	using System;
-	using System.Windows.Forms;
-	using System.Drawing;
 
 
 	/// <summary>
-	/// Exampels of curves & polygones
+	/// Examples of curves & polygons
 	/// </summary>
 	public class ex_curves
 	{
 
-		// Fast cicile
+		// Fast circle
 		static private void Ex_Curve1(int  pdf, int  page)
 		{
 			//  arc with 4 bezier curves for circle
@@ -69,16 +67,16 @@ namespace PDFXC
 
 			Common.Title(pdf, page, cx, cy - R - Common.I2L(0.1), "CHINA MONAD", Common.P2L(15.0)) ;
 
-			PDFXC_Funcs.PXC_SetLineWidth(page, (double)1) ;
+			PDFXC_Funcs.PXC_SetLineWidth(page, 1) ;
 			PDFXC_Funcs.PXC_SetDrawingColor(page, Common.black) ;
 
 			// Left half of the big circle, then two small half circles along the vertical
 			// diameter, make the S-shaped lobe that gets filled.
-			PDFXC_Funcs.PXC_Arc(page, ref c, R, (double)90, (double)-90);
+			PDFXC_Funcs.PXC_Arc(page, ref c, R, 90, -90);
 
-			PDFXC_Funcs.PXC_Arc(page, ref aa, r, (double)270, (double)90);
+			PDFXC_Funcs.PXC_Arc(page, ref aa, r, 270, 90);
 
-			PDFXC_Funcs.PXC_Arc(page, ref bb, r, (double)-90, (double)90);
+			PDFXC_Funcs.PXC_Arc(page, ref bb, r, -90, 90);
 
 			PDFXC_Funcs.PXC_Circle(page, ref aa, Common.I2L(0.1)) ;
 
@@ -90,7 +88,7 @@ namespace PDFXC
 
 			// The outline is stroked on its own after the fill because FillPath consumes the
 			// current path.
-			PDFXC_Funcs.PXC_Arc(page, ref c, R, (double)90, (double)270) ;
+			PDFXC_Funcs.PXC_Arc(page, ref c, R, 90, 270) ;
 
 			PDFXC_Funcs.PXC_StrokePath(page, false) ;
 
@@ -115,8 +113,8 @@ namespace PDFXC
 			double angle = -90.0;
 			for(int i=0; i<N; i++)
 			{
-				pts[i].x = cx + R*(double)Math.Cos(angle*3.1415926535/180);
-				pts[i].y = cy - R*(double)Math.Sin(angle*3.1415926535/180);
+				pts[i].x = cx + R*Math.Cos(angle*3.1415926535/180);
+				pts[i].y = cy - R*Math.Sin(angle*3.1415926535/180);
 				angle += 360.0/N;
 			}
 
@@ -148,8 +146,8 @@ namespace PDFXC
 			for (int i = 0; i < 200; i++)
 			{
 				phi = 3.1415926535 * i / 100.0 ;
-				x = cx + R * (double)Math.Cos (3.0 * phi);
-				y = cy - R * (double)Math.Sin (5.0 * phi);
+				x = cx + R * Math.Cos (3.0 * phi);
+				y = cy - R * Math.Sin (5.0 * phi);
 
 				// The first point has to open the subpath with MoveTo; every later one extends it.
 				if (i > 0)

@@ -8,7 +8,7 @@ namespace PDFXC {
 			if (Common.IS_DS_FAILED(res))
 				return res;
 			double x, y, w, h, x1, y1, w1, h1;
-			x = Common.I2L(1 );
+			x = Common.I2L(1);
 			y = Common.PH - Common.I2L(1);
 			w = Common.PW - Common.I2L(2);
 			h = Common.PH / 2 - Common.I2L(2);
@@ -18,8 +18,8 @@ namespace PDFXC {
 			h1 = h - Common.I2L(1);
 			x1 = x + Common.I2L(0.5);
 			y1 = y - Common.I2L(0.5);
-			IntPtr parent = (IntPtr)0;
-			IntPtr child = (IntPtr)0;
+			IntPtr parent = IntPtr.Zero;
+			IntPtr child = IntPtr.Zero;
 			// Handle 1 is passed as the sibling for every child entry, unlike the 0 used for the
 			// first entries; all children are attached through this same value.
 			IntPtr prior_child = (IntPtr)1;
