@@ -201,9 +201,9 @@ Public Class MainForm
             ' byte after the message.
             ReDim arrErrMsg(nErrMsgLen)
             NetLib.NXC_Err_FormatErrorCode(ret, arrErrMsg, nErrMsgLen)
-            Dim mynewStr As String = ""
-            Bytes2StringA(mynewStr, arrErrMsg)
-            sResult = sResult & mynewStr
+            Dim sErrMsg As String = ""
+            Bytes2StringA(sErrMsg, arrErrMsg)
+            sResult = sResult & sErrMsg
             arrErrMsg = Nothing
         Else
             sResult = sResult & "OK"
