@@ -817,7 +817,7 @@ namespace IxneTro
 				}
 			}
 			else if (chkPassiveMode.Checked)
-				dwFlags |= 1;
+				dwFlags |= (int)NetLib.NXC_xTPSendFlags.SFlag_FTP_PassiveMode;
 
 			// On failure the function returns before Free, so Free is only called on a handle that
 			// Init returned.
