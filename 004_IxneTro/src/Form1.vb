@@ -169,7 +169,7 @@ Public Class Form1
 
 #End Region
 
-#Region " Uplaoder "
+#Region " Uploader "
 
 	Private Function DoUpload() As Integer
 		Dim nRet As Integer
@@ -220,8 +220,8 @@ Public Class Form1
 			End If
 		Else
 			If Me.chkPassiveMode.Checked Then
-				' Bit 1 asks for passive mode; it is only set for FTP.
-				nFlags = nFlags Or 1
+				' Passive mode is only set for FTP.
+				nFlags = nFlags Or NetLib.NXC_xTPSendFlags.SFlag_FTP_PassiveMode
 			End If
 		End If
 
@@ -277,7 +277,7 @@ Public Class Form1
 		szStr = Nothing
 		' The first call passes no buffer and length 0 to learn the message length. The buffer
 		' gets nLen + 2 bytes, e.g. 10 gives 12, so a terminating zero fits.
-		nLen = (NetLib.NXC_Err_FormatErrorCode(nRet, szStr, 0))
+		nLen = NetLib.NXC_Err_FormatErrorCode(nRet, szStr, 0)
 
 		Me.lblStatus.Text = "Result: "
 
