@@ -112,7 +112,7 @@ Public Class TwainHelper
 
     ''' <summary>Logs the result of a call and throws when it failed.</summary>
     Private Sub Check(ByVal ret As Integer, ByVal func As String, ByVal message As String)
-        Debuggi.WriteLine(func, ret)
+        DebugLog.WriteLine(func, ret)
         If ret = Twain_Def.TW_OK Then
             AddLog("  >>> Operation Successful")
             Return

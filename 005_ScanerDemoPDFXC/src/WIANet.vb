@@ -339,7 +339,7 @@ Public Class WiaHelper
         ' A zero handle means creation failed. The object then stays unusable and every device
         ' method throws.
         m_object = WIA_Def.SXC_CreateWiaObject(unlockKey, DevCode)
-        Debuggi.WriteLine("SXC_CreateWiaObject", m_object, False)
+        DebugLog.WriteLine("SXC_CreateWiaObject", m_object, False)
 
         If m_object = 0 Then
             AddLog("ERROR")
@@ -351,7 +351,7 @@ Public Class WiaHelper
         AddLog("Initializing WIA library...")
         Dim ret As Integer
         ret = WIA_Def.SXC_CreateWIAManager(m_object)
-        Debuggi.WriteLine("SXC_CreateWiaManager", m_object, False)
+        DebugLog.WriteLine("SXC_CreateWiaManager", m_object, False)
         ' If the manager cannot be initialised, the native object is deleted before throwing, so
         ' no half-initialised handle is left in m_object.
         If Not TraceError(ret) Then
@@ -368,7 +368,7 @@ Public Class WiaHelper
         If m_object <> 0 Then
             Dim ret As Integer
             ret = WIA_Def.SXC_DeleteWiaObject(m_object)
-            Debuggi.WriteLine("SXC_DeleteWiaObject", ret, False)
+            DebugLog.WriteLine("SXC_DeleteWiaObject", ret, False)
             m_object = 0
         End If
     End Sub
@@ -384,7 +384,7 @@ Public Class WiaHelper
         Dim ret As Integer
         ' The device dialog is owned by the parent form's window.
         ret = WIA_Def.SXC_WIASelectDeviceGUI(m_object, m_Parent.Handle)
-        Debuggi.WriteLine("SXC_WIASelectDeviceGUI", ret, False)
+        DebugLog.WriteLine("SXC_WIASelectDeviceGUI", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIASelectDeviceGUI", "Can't select device using UI")
         End If
@@ -401,7 +401,7 @@ Public Class WiaHelper
         Dim ret As Integer
         ' Uses the LPStr variant, so DevID is passed as a narrow (ANSI) string.
         ret = WIA_Def.SXC_WIASelectDeviceByID2(m_object, DevID)
-        Debuggi.WriteLine("SXC_WIASelectDeviceByID2", ret, False)
+        DebugLog.WriteLine("SXC_WIASelectDeviceByID2", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIASelectDeviceByID2", "Can't select device by ID")
         End If
@@ -419,7 +419,7 @@ Public Class WiaHelper
         ' DevNum is written by the native call. Its value is meaningful only when no exception is
         ' thrown.
         ret = WIA_Def.SXC_WIAGetDeviceNumber(m_object, DevNum)
-        Debuggi.WriteLine("SXC_WIAGetDeviceNumber", ret, False)
+        DebugLog.WriteLine("SXC_WIAGetDeviceNumber", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIAGetDeviceNumber", "Can't retrieve devices count")
         End If
@@ -436,7 +436,7 @@ Public Class WiaHelper
         AddLog("Getting Device information...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIAGetDeviceInfo(m_object, pInfo)
-        Debuggi.WriteLine("SXC_WIAGetDeviceInfo", ret, False)
+        DebugLog.WriteLine("SXC_WIAGetDeviceInfo", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIAGetDeviceInfo", "Can't retrieve device information")
         End If
@@ -456,7 +456,7 @@ Public Class WiaHelper
         Dim arr(DevNum) As WIA_Def.WIA_Device_Information
         ' The whole array goes to the native side, which fills DevNum elements.
         ret = WIA_Def.SXC_WIAGetAllDevices(m_object, arr, DevNum)
-        Debuggi.WriteLine("SXC_GetSourcesInfo", ret)
+        DebugLog.WriteLine("SXC_GetSourcesInfo", ret)
         ' pInfo is assigned before the result check, so the caller receives the array even when
         ' the next line throws.
         pInfo = arr
@@ -475,7 +475,7 @@ Public Class WiaHelper
         AddLog("Setting color mode...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIASetColorMode(m_object, mode)
-        Debuggi.WriteLine("SXC_WIASetColorMode", ret, False)
+        DebugLog.WriteLine("SXC_WIASetColorMode", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIASetColorMode", "Can't set color mode")
         End If
@@ -494,7 +494,7 @@ Public Class WiaHelper
         ' this call returns. userData and progressUserData are both 0, and MaxCount is 1.
         ret = WIA_Def.SXC_WIADoTransfer( _
             m_object, m_GetDataProc, 0, 1, m_ProgressProc, 0)
-        Debuggi.WriteLine("SXC_WIADoTransfer", ret, False)
+        DebugLog.WriteLine("SXC_WIADoTransfer", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIADoTransfer", "Can't do transfer")
         End If
@@ -512,7 +512,7 @@ Public Class WiaHelper
         ' Same as Scan, except the device's own dialog is shown first.
         ret = WIA_Def.SXC_WIADoTransferGUI( _
             m_object, m_GetDataProc, 0, 1, m_ProgressProc, 0)
-        Debuggi.WriteLine("SXC_WIADoTransferGUI", ret, False)
+        DebugLog.WriteLine("SXC_WIADoTransferGUI", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIADoTransferGUI", "Can't do transfer")
         End If
@@ -537,7 +537,7 @@ Public Class WiaHelper
         AddLog("Getting minimal & maximal X resolution...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIAGetMinMax_XRes(m_object, minVal, maxVal)
-        Debuggi.WriteLine("SXC_WIAGetMinMax_XRes", ret, False)
+        DebugLog.WriteLine("SXC_WIAGetMinMax_XRes", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIAGetMinMax_XRes", "Can't retrieve max & min X resolution")
         End If
@@ -553,7 +553,7 @@ Public Class WiaHelper
         AddLog("Getting minimal & maximal Y resolution...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIAGetMinMax_YRes(m_object, minVal, maxVal)
-        Debuggi.WriteLine("SXC_WIAGetMinMax_YRes", ret, False)
+        DebugLog.WriteLine("SXC_WIAGetMinMax_YRes", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIAGetMinMax_YRes", "Can't retrieve max & min Y resolution")
         End If
@@ -569,7 +569,7 @@ Public Class WiaHelper
         AddLog("Getting current X & Y resolution...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIAGetCurXYRes(m_object, xRes, yRes)
-        Debuggi.WriteLine("SXC_WIAGetCurXYRes", ret, False)
+        DebugLog.WriteLine("SXC_WIAGetCurXYRes", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIAGetCurXYRes", "Can't retrieve current X & Y resolution")
         End If
@@ -586,7 +586,7 @@ Public Class WiaHelper
         AddLog("Setting current X & Y resolution...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIASetCurXYRes(m_object, xRes, yRes)
-        Debuggi.WriteLine("SXC_WIASetCurXYRes", ret, False)
+        DebugLog.WriteLine("SXC_WIASetCurXYRes", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIASetCurXYRes", "Can't set current X & Y resolution")
         End If
@@ -602,7 +602,7 @@ Public Class WiaHelper
         AddLog("Getting optical X resolution...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIAGetOpticalXRes(m_object, val)
-        Debuggi.WriteLine("SXC_WIAGetOpticalXRes", ret, False)
+        DebugLog.WriteLine("SXC_WIAGetOpticalXRes", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIAGetOpticalXRes", "Can't retrieve optical X resolution")
         End If
@@ -610,7 +610,7 @@ Public Class WiaHelper
 
 
     ' Get optical Y resolution
-    Public Sub SetOpticalYRes(ByRef val As Integer)
+    Public Sub GetOpticalYRes(ByRef val As Integer)
         ' Check object
         If m_object = 0 Then
             Throw New EmptyWIAObjectException()
@@ -619,7 +619,7 @@ Public Class WiaHelper
         AddLog("Getting optical Y resolution...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIAGetOpticalYRes(m_object, val)
-        Debuggi.WriteLine("SXC_WIAGetOpticalYRes", ret, False)
+        DebugLog.WriteLine("SXC_WIAGetOpticalYRes", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIAGetOpticalYRes", "Can't retrieve optical Y resolution")
         End If
@@ -636,7 +636,7 @@ Public Class WiaHelper
         AddLog("Getting maximal width & height...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIAGetMaxWH(m_object, w, h)
-        Debuggi.WriteLine("SXC_WIAGetMaxWH", ret, False)
+        DebugLog.WriteLine("SXC_WIAGetMaxWH", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIAGetMaxWH", "Can't retrieve width & height")
         End If
@@ -652,7 +652,7 @@ Public Class WiaHelper
         AddLog("Getting handling information...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIAGetHandlingInfo(m_object, pHandling)
-        Debuggi.WriteLine("SXC_WIAGetHandlingInfo", ret, False)
+        DebugLog.WriteLine("SXC_WIAGetHandlingInfo", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIAGetHandlingInfo", "Can't retrieve handling information")
         End If
@@ -668,7 +668,7 @@ Public Class WiaHelper
         AddLog("Selecting handler...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIASelectHandler(m_object, mode)
-        Debuggi.WriteLine("SXC_WIASelectHandler", ret, False)
+        DebugLog.WriteLine("SXC_WIASelectHandler", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIASelectHandler", "Can't selecting handler")
         End If
@@ -684,7 +684,7 @@ Public Class WiaHelper
         AddLog("Setting scanning geometry...")
         Dim ret As Integer
         ret = WIA_Def.SXC_WIASetScanGeometry(m_object, pScanGeom)
-        Debuggi.WriteLine("SXC_WIASetScanGeometry", ret, False)
+        DebugLog.WriteLine("SXC_WIASetScanGeometry", ret, False)
         If Not TraceError(ret) Then
             Throw New CommonException("SXC_WIASetScanGeometry", "Can't setting scanning geometry")
         End If
@@ -847,7 +847,7 @@ Public Class WiaScaner
 
         ' The native value is a fraction, converted here to percent. For example, 0.5 becomes 50.
         PerCents = PerCents * 100
-        Debuggi.WriteLine(PerCents.ToString)
+        DebugLog.WriteLine(PerCents.ToString)
         m_ProgressForm.SetVal(PerCents)
         ' The form is hidden at 99 rather than 100 percent. The flag is reset so the next transfer
         ' shows it again.

@@ -109,7 +109,7 @@ Public NotInheritable Class CommonException
     End Sub
 End Class
 
-Public Class Debuggi
+Public Class DebugLog
     Public Shared Sub WriteLine(ByVal s As String)
         Debug.WriteLine(s)
     End Sub

@@ -114,7 +114,7 @@ Partial Public Class frmChild
 	''' Converts inches to PDF points at 72 per inch, so 8.5 x 11 in becomes 612 x 792.
 	''' </summary>
 	Private Function I2L(ByVal x As Double) As Double
-		Return (x * (72))
+		Return x * 72
 	End Function
 
 	Public Function SaveToFile() As Boolean
@@ -189,10 +189,10 @@ Partial Public Class frmChild
 				Return False
 			End If
 
-			Dim EymageWidth As Double = 0R
-			Dim EymageHeigth As Double = 0R
-			hr = PXC_GetImageDimension(pdf, Image, EymageWidth, EymageHeigth)
-			hr = PXC_PlaceImage(page, Image, 0, EymageHeigth, EymageWidth, EymageHeigth)
+			Dim ImageWidth As Double = 0R
+			Dim ImageHeight As Double = 0R
+			hr = PXC_GetImageDimension(pdf, Image, ImageWidth, ImageHeight)
+			hr = PXC_PlaceImage(page, Image, 0, ImageHeight, ImageWidth, ImageHeight)
 
 			hr = PXC_WriteDocumentA(pdf, filename)
 			If IS_DS_FAILED(hr) Then ErrorBox(Me, "Can't write pdf file!")
