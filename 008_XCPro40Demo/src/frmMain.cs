@@ -312,7 +312,7 @@ namespace XCPro40Demo
 			Form frm = null;
 			String str="";
 			// OK is only a default. Every case overwrites it with the dialog's actual result.
-			DialogResult rest = DialogResult.OK;
+			DialogResult result = DialogResult.OK;
 			// Each case number must match the value its radio button handler stores. An unmatched
 			// value opens nothing, and because str stays empty the viewer is skipped.
 			switch(m_Selected) 
@@ -320,7 +320,7 @@ namespace XCPro40Demo
 				case 1:
 				{
 					frm = new frmMerge();                                     
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					// Reading the output after ShowDialog returns is valid because a form shown
 					// modally is hidden, not disposed, when it closes.
 					str = ((frmMerge)frm).GetOutputStr();
@@ -329,7 +329,7 @@ namespace XCPro40Demo
 				case 2:
 				{
 					frm = new frmOptimization();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					// Operations that leave str empty never launch the viewer. Their handlers also
 					// grey out chkRun.
 					str="";			
@@ -338,84 +338,84 @@ namespace XCPro40Demo
 				case 3:
 				{
 					frm = new frmExtractPages();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str = ((frmExtractPages)frm).GetOutputStr();			
 					break;
 				}
 				case 4:
 				{
 					frm = new frmExtractImages();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str = ((frmExtractImages)frm).GetOutputStr();			
 					break;
 				}
 				case 5:
 				{
 					frm = new frmPageInfo();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str="";		
 					break;
 				}
 				case 6:
 				{
 					frm = new frmRotatePage();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str = ((frmRotatePage)frm).GetOutputStr();					
 					break;
 				}
 				case 7:
 				{
 					frm = new frmOutlines();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str = ((frmOutlines)frm).GetOutputStr();					
 					break;
 				}
 				case 8:
 				{
 					frm = new frmWatermark();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str = ((frmWatermark)frm).GetOutputStr();							
 					break;
 				}
 				case 9:
 				{
 					frm = new frmPDFVer();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str="";				
 					break;
 				}
 				case 10:
 				{
 					frm = new frmCropPage();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str = ((frmCropPage)frm).GetOutputStr();				
 					break;
 				}
 				case 11:
 				{
 					frm = new frmCopyPage();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str = ((frmCopyPage)frm).GetOutputStr();				
 					break;
 				}
 				case 12:
 				{
 					frm = new frmRemove();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str=((frmRemove)frm).GetOutputStr();					
 					break;
 				}
 				case 13:
 				{
 					frm = new frmTextExtraction();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str = "";					
 					break;
 				}
 				case 14:
 				{
 					frm = new frmSignDocument();									 
-					rest = frm.ShowDialog(this);
+					result = frm.ShowDialog(this);
 					str=((frmSignDocument)frm).GetOutputStr();					
 					break;
 				}                                 
@@ -424,7 +424,7 @@ namespace XCPro40Demo
 				frm.Dispose();
 			// Disabling chkRun does not clear Checked, so the empty-string test, not chkRun, is
 			// what keeps the viewer from opening for the empty-output operations.
-			if((rest == DialogResult.OK) && chkRun.Checked && (str != ""))
+			if((result == DialogResult.OK) && chkRun.Checked && (str != ""))
 			{
 				//Run default PDF Viewer					
 				ViewPdf(str);
