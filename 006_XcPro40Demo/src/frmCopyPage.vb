@@ -41,7 +41,6 @@ Public Class frmCopyPage
                 udPageFrom.Value = 1
                 udPageTo.Maximum = m_PagesCount
                 udPageTo.Value = m_PagesCount
-                txtInputPDF.Text = strPath
                 EnableAll(True)
             Catch ex As Exception
                 OnError()
@@ -121,8 +120,8 @@ Public Class frmCopyPage
         End If
         ' do copy
         Dim nResult As Integer
-        Dim pdf_Input As Integer = 0
-        nResult = PXCp_Init(pdf_Input, g_RegKey, g_DevCode)
+        Dim pdf_Output As Integer = 0
+        nResult = PXCp_Init(pdf_Output, g_RegKey, g_DevCode)
 
         ' Copy page into end of the file
         Dim StructPageRange(0) As PXCp_CopyPageRange
@@ -130,19 +129,19 @@ Public Class frmCopyPage
         StructPageRange(0).EndPage = pageTo
         StructPageRange(0).InsertBefore = -1
 
-        ' m_pdf is the source read from the input file; pdf_Input was only initialised, so it is
-        ' the new document that receives the pages.
-        nResult = PXCp_InsertPagesTo(m_pdf, pdf_Input, StructPageRange, 1, 0)
+        ' m_pdf is the source read from the input file; pdf_Output is the new document that
+        ' receives the pages.
+        nResult = PXCp_InsertPagesTo(m_pdf, pdf_Output, StructPageRange, 1, 0)
 
         ' Save modified file
-        If PXCp_Error.IS_DS_SUCCESSFUL(nResult) Then nResult = PXCp_WriteDocumentW(pdf_Input, m_strToOutput, _
+        If PXCp_Error.IS_DS_SUCCESSFUL(nResult) Then nResult = PXCp_WriteDocumentW(pdf_Output, m_strToOutput, _
                 PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0)
         If PXCp_Error.IS_DS_FAILED(nResult) Then
             PXCp_Error.ShowDSErrorString(Me, nResult)
             DialogResult = DialogResult.Cancel
         End If
 
-        PXCp_Delete(pdf_Input)
+        PXCp_Delete(pdf_Output)
         PXCp_Delete(m_pdf)
         m_pdf = 0
     End Sub

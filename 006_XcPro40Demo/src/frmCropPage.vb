@@ -39,7 +39,6 @@ Public Class frmCropPage
                 txtPages.Text = m_PagesCount.ToString()
 
                 udPageNum.Maximum = m_PagesCount
-                txtInputPDF.Text = strFile
 
                 res = PXCp_PageGetBox(m_pdf, 0, PXC_PageBox.PB_CropBox, pageBox)
                 ' If reading the crop box of the first page returns this code, the media box is

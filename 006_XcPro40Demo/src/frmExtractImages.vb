@@ -171,12 +171,6 @@ Public Class frmExtractImages
         fromP = CType(udFromPage.Value, Integer)
         toP = CType(udToPage.Value, Integer)
 
-        Dim strPrefix As String
-        strPrefix = txtImagePrefix.Text
-        If strPrefix = "" Then
-            strPrefix = "IMG"
-        End If
-
         Dim res As Integer = 0
         Dim FirstImage As Integer
         Dim ToSaveFile As Integer

@@ -49,7 +49,7 @@ Public Class frmExtractPages
                 'Create the instance of the component
                 res = XCPro40_Defs.PXCp_Init(m_pdf, XCPro40_Defs.g_RegKey, XCPro40_Defs.g_DevCode)
                 'Load the PDF file
-                res = XCPro40_Defs.PXCp_ReadDocumentW(m_pdf, CType(m_strFileName, String), 0)
+                res = XCPro40_Defs.PXCp_ReadDocumentW(m_pdf, m_strFileName, 0)
                 If PXCp_Error.IS_DS_FAILED(res) Then Throw New Exception(PXCp_Error.GetDSErrorString(res))
                 'Get the number pages of the document
                 res = XCPro40_Defs.PXCp_GetPagesCount(m_pdf, m_PagesCount)

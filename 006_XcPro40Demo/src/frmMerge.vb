@@ -52,12 +52,11 @@ Public Class frmMerge
             Try
                 Dim PagesCount As Integer = 0
                 Dim nDocHandle As Integer = 0
-                Dim ilRes As String
+                Dim ilRes As Integer
 
                 Dim strFileName As String
                 strFileName = openFileDlg.FileName
 
-                ilRes = 0
                 ilRes = XCPro40_Defs.PXCp_Init(nDocHandle, XCPro40_Defs.g_RegKey, XCPro40_Defs.g_DevCode)
                 ilRes = XCPro40_Defs.PXCp_ReadDocumentW(nDocHandle, strFileName, 0)
                 If PXCp_Error.IS_DS_FAILED(ilRes) Then

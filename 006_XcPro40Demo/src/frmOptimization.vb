@@ -94,7 +94,6 @@ Public Class frmOptimization
         Me.btnRemove.Enabled = False
         Me.btnRemoveAll.Enabled = False
         Me.btnOK.Enabled = False
-        Me.btnOK.Enabled = False
         ' Select stays enabled here so the user can always add a file, even after a failure or
         ' when the list is empty.
         Me.btnSelect.Enabled = True
@@ -111,7 +110,6 @@ Public Class frmOptimization
         ' Must stay the full path, because btnOK_Click opens and overwrites the file through it.
         TempItem.Text = strFileName
         TempItem.SubItems.Add(PagesCount.ToString)
-        TempStr = FileSize.ToString
         TempStr = GetSeparatedString(FileSize.ToString)
         TempItem.SubItems.Add(TempStr)
 

@@ -50,20 +50,20 @@ Public Class frmOutlines
                 If m_pdf > 0 Then
                     XCPro40_Defs.PXCp_Delete(m_pdf)
                 End If
-                Dim m_rc As Integer
-                m_rc = XCPro40_Defs.PXCp_Init(m_pdf, XCPro40_Defs.g_RegKey, XCPro40_Defs.g_DevCode)
-                m_rc = XCPro40_Defs.PXCp_ReadDocumentW(m_pdf, m_strFileName, 0)
-                If PXCp_Error.IS_DS_FAILED(m_rc) Then Throw New Exception(PXCp_Error.GetDSErrorString(m_rc))
-                m_rc = XCPro40_Defs.PXCp_GetPagesCount(m_pdf, m_PagesCount)
+                Dim rc As Integer
+                rc = XCPro40_Defs.PXCp_Init(m_pdf, XCPro40_Defs.g_RegKey, XCPro40_Defs.g_DevCode)
+                rc = XCPro40_Defs.PXCp_ReadDocumentW(m_pdf, m_strFileName, 0)
+                If PXCp_Error.IS_DS_FAILED(rc) Then Throw New Exception(PXCp_Error.GetDSErrorString(rc))
+                rc = XCPro40_Defs.PXCp_GetPagesCount(m_pdf, m_PagesCount)
 
                 ' The tree is rebuilt from scratch for each opened file.
                 treeView.Nodes.Clear()
                 EnableAll()
 
-                Dim m_firstBM As Integer
-                m_rc = XCPro40_Defs.PXCp_GetRootBMItem(m_pdf, m_firstBM)
-                If PXCp_Error.IS_DS_SUCCESSFUL(m_rc) Then
-                    ReadOutline(m_firstBM, Nothing, Nothing)
+                Dim firstBM As Integer
+                rc = XCPro40_Defs.PXCp_GetRootBMItem(m_pdf, firstBM)
+                If PXCp_Error.IS_DS_SUCCESSFUL(rc) Then
+                    ReadOutline(firstBM, Nothing, Nothing)
                 End If
             Catch exp As Exception
                 OnError()
@@ -89,7 +89,7 @@ Public Class frmOutlines
             Return Nothing
         End If
 
-        Dim m_treeNode As TreeNode = Nothing
+        Dim treeNode As TreeNode = Nothing
         If BMInfo.LengthOfTitle <> 0 Then
             ' The first call only reported the title length. This string just sizes an unmanaged
             ' buffer of that many characters, and the second call overwrites its contents.
@@ -106,41 +106,41 @@ Public Class frmOutlines
             Marshal.FreeHGlobal(BMInfo.TitleW)
 
             If (NodeParent Is Nothing) Then
-                m_treeNode = treeView.Nodes.Add(tmpTitleBuffW)
+                treeNode = treeView.Nodes.Add(tmpTitleBuffW)
             Else
-                m_treeNode = NodeParent.Nodes.Add(tmpTitleBuffW)
+                treeNode = NodeParent.Nodes.Add(tmpTitleBuffW)
             End If
             ' Tag holds the bookmark handle. New, Edit and Delete read it back with CInt, so every
             ' node must carry an Integer tag.
-            m_treeNode.Tag = bmHandle
+            treeNode.Tag = bmHandle
         End If
 
-        Dim m_bmChild As Integer
-        rc = XCPro40_Defs.PXCp_BMGetItem(m_pdf, bmHandle, XCPro40_Defs.PXCp_OutlinePos.PBM_CHILD, m_bmChild)
+        Dim bmChild As Integer
+        rc = XCPro40_Defs.PXCp_BMGetItem(m_pdf, bmHandle, XCPro40_Defs.PXCp_OutlinePos.PBM_CHILD, bmChild)
         If PXCp_Error.IS_DS_SUCCESSFUL(rc) Then
-            ' Children hang under this node. When the bookmark has no title, m_treeNode is
+            ' Children hang under this node. When the bookmark has no title, treeNode is
             ' Nothing, so its children land at the tree root.
-            ReadOutline(m_bmChild, m_treeNode, Nothing)
+            ReadOutline(bmChild, treeNode, Nothing)
         End If
 
-        Dim m_bmNext As Integer
-        rc = XCPro40_Defs.PXCp_BMGetItem(m_pdf, bmHandle, XCPro40_Defs.PXCp_OutlinePos.PBM_NEXT, m_bmNext)
+        Dim bmNext As Integer
+        rc = XCPro40_Defs.PXCp_BMGetItem(m_pdf, bmHandle, XCPro40_Defs.PXCp_OutlinePos.PBM_NEXT, bmNext)
         If PXCp_Error.IS_DS_SUCCESSFUL(rc) Then
             ' Siblings reuse NodeParent so they stay on the same level. Each sibling adds one more
             ' level of recursion.
-            ReadOutline(m_bmNext, NodeParent, Nothing)
+            ReadOutline(bmNext, NodeParent, Nothing)
         End If
 
         ' The open or closed state is applied after the children have been attached.
-        If m_treeNode IsNot Nothing Then
+        If treeNode IsNot Nothing Then
             If BMInfo.bOpen = 1 Then
-                m_treeNode.Expand()
+                treeNode.Expand()
             Else
-                m_treeNode.Collapse()
+                treeNode.Collapse()
             End If
         End If
 
-        Return m_treeNode
+        Return treeNode
     End Function
 
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
@@ -321,14 +321,14 @@ Public Class frmOutlines
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        Dim m_rc As Integer = 0
-        m_rc = XCPro40_Defs.PXCp_WriteDocumentW( _
+        Dim rc As Integer = 0
+        rc = XCPro40_Defs.PXCp_WriteDocumentW( _
                     m_pdf, _
                     m_strToOutput, _
                     XCPro40_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, _
                     0)
-        If PXCp_Error.IS_DS_FAILED(m_rc) Then
-            PXCp_Error.ShowDSErrorString(Me, m_rc)
+        If PXCp_Error.IS_DS_FAILED(rc) Then
+            PXCp_Error.ShowDSErrorString(Me, rc)
             Return
         End If
         ' The document is released here, and the zeroed handle makes frmOutlines_Closed skip it.

@@ -35,7 +35,7 @@ Public Class frmPDFVer
         cmbNewVer.Items.Clear()
 
         Dim i As Integer
-        For i = 0 To 6
+        For i = 0 To m_iVers.Length - 1
             If m_iVers(i) <> m_CurVer Then
                 cmbNewVer.Items.Add(m_sVers(i))
             End If
@@ -91,14 +91,13 @@ Public Class frmPDFVer
                 txtCurVer.Text = m_sVers(m_CurVer - XCPro40_Defs.PXC_SpecVersion.PXC_Version_1_0)
 
                 cmbNewVer.Enabled = True
-                txtInput.Text = strInput
 
                 LoadComboVersions()
                 EnableAll(True)
 
-            Catch ERR As Exception
+            Catch ex As Exception
                 OnError()
-                MessageBox.Show(ERR.Message, "PDF Toolbox", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(ex.Message, "PDF Toolbox", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub

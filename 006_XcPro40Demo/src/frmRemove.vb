@@ -23,10 +23,8 @@ Public Class frmRemove
                 hr = PXCp_GetPagesCount(m_pdf, m_PagesCount)
                 Me.txtPages.Text = m_PagesCount.ToString()
                 ' Limit the spinner to the new page count and restart at the first page.
-                Me.udPage.Maximum = CDec(m_PagesCount)
+                Me.udPage.Maximum = m_PagesCount
                 Me.udPage.Value = 1
-
-                Me.txtInputPDF.Text = strInputPDF
 
                 EnableAll(True)
             Catch ex As System.Exception

@@ -43,11 +43,11 @@ Public Class frmWatermark
                 retVal = PXCp_GetPagesCount(m_pdf, m_PagesCount)
                 txtPagesCount.Text = m_PagesCount.ToString
 
-                udPageNum.Minimum = System.Convert.ToDecimal(1)
+                udPageNum.Minimum = 1
                 ' The image page selector is bounded to 1 through the page count of the loaded
                 ' file.
                 udPageNum.Maximum = m_PagesCount
-                udPageNum.Increment = System.Convert.ToDecimal(1)
+                udPageNum.Increment = 1
 
                 ' Settings stay disabled until a PDF has been loaded.
                 EnableAll(True)
@@ -137,21 +137,16 @@ Public Class frmWatermark
 
     Private Sub InitFontAndModeLists()
         Dim I As Integer
-        ' The bounds 0 To 13 and 0 To 3 match the lengths of m_FontNames and m_ModeNames and must
-        ' change with them.
-        For I = 0 To 13
+        For I = 0 To m_FontNames.Length - 1
             lstFont.Items.Add(m_FontNames(I))
         Next
 
-        For I = 0 To 3
+        For I = 0 To m_ModeNames.Length - 1
             lstTextMode.Items.Add(m_ModeNames(I))
         Next
 
-        Dim defaultValue As Integer
-        defaultValue = 20
-        txtFontSize.Text = defaultValue.ToString()
-        defaultValue = 2
-        txtLineWidth.Text = defaultValue.ToString()
+        txtFontSize.Text = "20"
+        txtLineWidth.Text = "2"
 
         txtFont.Text = m_FontNames(0)
         txtTextMode.Text = m_ModeNames(0)
