@@ -40,23 +40,23 @@ namespace XCProDemo_aspnet
 
 		public static string GetSeparatedString(string str)
 		{
-			string out1 = str;
+			string output = str;
 			int len = str.Length;
             // Start at len % 3 so the first group holds the leftover digits; "1234567" gives i = 1
             // and ends as "1 234 567". When the length is a multiple of 3, i starts at 0 and no
             // leading space is added.
             int i = len - len/3*3;
 
-		   for(; i < out1.Length; i = i + 3)
+		   for(; i < output.Length; i = i + 3)
 		      if (i > 0)
 			  {
-			     out1 = out1.Insert (i, " ");
+			     output = output.Insert (i, " ");
 			     // Step past the inserted space so the next insert lands three original characters
 			     // on.
 			     i += 1;
 			  }
 					
-			return out1;
+			return output;
 		}
 
 		public static int GetFileSize(string filename)
@@ -90,7 +90,7 @@ namespace XCProDemo_aspnet
 						File.Delete(d);
 				else 
 				{
-					DirectoryInfo directoryInfo = Directory.CreateDirectory(tempDir);
+					Directory.CreateDirectory(tempDir);
 				}
 			}
 			catch(Exception ex)

@@ -105,8 +105,8 @@ namespace XCProDemo_aspnet
     private void LoadComboVersions()
     {
       cmbNewVer.Items.Clear();
-		  for( int i=0; i<7; i++ )
-			  if( ((int)((int)m_CurVer)) != m_iVers[i] )
+		  for( int i=0; i<m_iVers.Length; i++ )
+			  if( (int)m_CurVer != m_iVers[i] )
 				  cmbNewVer.Items.Add( m_sVers[i] );
       cmbNewVer.SelectedIndex  = Math.Min( ((int)m_CurVer) - (int)(XCPro_Defs.PXC_SpecVersion.PDF_Ver10),
         cmbNewVer.Items.Count - 1 );

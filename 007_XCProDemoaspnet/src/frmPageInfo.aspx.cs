@@ -114,20 +114,20 @@ namespace XCProDemo_aspnet
 				XCPro_Defs.PXCp_Delete(m_PDF); m_PDF = 0;
 			}
 			
-			string str = common.DownloadFileToDir(this, inpBrowse.ID, inpBrowse.PostedFile, lblStatus);
+			string strFileName = common.DownloadFileToDir(this, inpBrowse.ID, inpBrowse.PostedFile, lblStatus);
 
-			if (str != null)
+			if (strFileName != null)
 			{
 				if (inpBrowse.PostedFile.ContentLength > 0)
 				{
 					txtInputPDF.Text = inpBrowse.PostedFile.FileName;
 				}
 			  
-				int fileSize = common.GetFileSize(str);
+				int fileSize = common.GetFileSize(strFileName);
 				int pdf = 0;
 
 				int status = XCPro_Defs.PXCp_Init(out pdf, XCPro_Defs.g_RegKey, XCPro_Defs.g_DevCode);
-				status = XCPro_Defs.PXCp_ReadDocumentW(pdf, str, 0);
+				status = XCPro_Defs.PXCp_ReadDocumentW(pdf, strFileName, 0);
 				if (!PXCp_Error.IS_DS_SUCCESSFUL(status))
 				{
 					XCPro_Defs.PXCp_Delete(pdf);
@@ -142,7 +142,7 @@ namespace XCProDemo_aspnet
 				txtPageNum.Text = "1";
 				EnableAll(true);
 				m_PDF = pdf;
-				m_FileName = str;
+				m_FileName = strFileName;
 				m_PagesCount = pagesCount;
 
 				cmbCoord_SelectedIndexChanged(sender, e);	

@@ -86,17 +86,17 @@ namespace XCProDemo_aspnet
 													   XCPro_Defs.PXC_TextRenderingMode.TextRenderingMode_FillStroke, XCPro_Defs.PXC_TextRenderingMode.TextRenderingMode_None};
 
 			int i = 0;
-			for(i=0; i<14; i++)
+			for(i=0; i<m_FontNames.Length; i++)
 			{
 				lstFonts.Items.Add(m_FontNames[i]);
 			}
-			for(i=0; i<4; i++)
+			for(i=0; i<m_ModeNames.Length; i++)
 			{
 				lstTextMode.Items.Add(m_ModeNames[i]);
 			}
 				
-			txtFontSize.Text = Convert.ToString(20);
-			txtLineWidth.Text = Convert.ToString(2);
+			txtFontSize.Text = "20";
+			txtLineWidth.Text = "2";
 			lstFonts.SelectedIndex = 0;
 			lstTextMode.SelectedIndex = 0;
 		}
@@ -112,7 +112,6 @@ namespace XCProDemo_aspnet
 
 				EnableAll(false);
 				pnlWaterImage.Visible = false;
-				m_PDF = 0;
 			}
 		}
 
@@ -149,9 +148,9 @@ namespace XCProDemo_aspnet
 				XCPro_Defs.PXCp_Delete(m_PDF); m_PDF = 0;
 			}
 
-			string str = common.DownloadFileToDir(this, inpBrowse.ID, inpBrowse.PostedFile, lblStatus);
+			string strFileName = common.DownloadFileToDir(this, inpBrowse.ID, inpBrowse.PostedFile, lblStatus);
 
-			if (str != null)
+			if (strFileName != null)
 			{
 				if (inpBrowse.PostedFile.ContentLength > 0)
 				{
@@ -161,7 +160,7 @@ namespace XCProDemo_aspnet
 				int pdf = 0;
 				int pagesCount = 0;
 				int status = XCPro_Defs.PXCp_Init(out pdf, XCPro_Defs.g_RegKey, XCPro_Defs.g_DevCode);
-				status = XCPro_Defs.PXCp_ReadDocumentW(pdf, str, 0);
+				status = XCPro_Defs.PXCp_ReadDocumentW(pdf, strFileName, 0);
 				if (!PXCp_Error.IS_DS_SUCCESSFUL(status))
 				{
 					XCPro_Defs.PXCp_Delete(pdf);
@@ -263,9 +262,9 @@ namespace XCProDemo_aspnet
 
 					int fontIndex = lstFonts.SelectedIndex;
 					int modeIndex = lstTextMode.SelectedIndex;
-					string strFont = txtFontColor.Text;
-					if (strFont[0] == '#')
-						strFont = strFont.Remove(0, 1);
+					string strFontColor = txtFontColor.Text;
+					if (strFontColor[0] == '#')
+						strFontColor = strFontColor.Remove(0, 1);
 
 					if (rdoWaterType.SelectedItem.Text == "Text")
 					{
@@ -278,7 +277,7 @@ namespace XCProDemo_aspnet
 						waterInfo.m_Mode = m_TRModes[modeIndex];
 						int lineWidth = Convert.ToInt32(txtLineWidth.Text);
 						waterInfo.m_LineWidth = lineWidth;
-						waterInfo.m_FColor = Convert.ToInt32(strFont, 16);
+						waterInfo.m_FColor = Convert.ToInt32(strFontColor, 16);
 
 						// FColor was filled with default R,G,B order, remap B and R components 
 						int nFColor = waterInfo.m_FColor;
@@ -309,9 +308,9 @@ namespace XCProDemo_aspnet
 					common.StringToShortArr(strWatermark, waterInfo.m_Text);
 					status = XCPro_Defs.PXCp_AddWatermark(m_PDF, ref waterInfo);
 
-					string strWorkDir = this.MapPath(Request.ApplicationPath+"/tmp/Result.pdf");
+					string strResult = this.MapPath(Request.ApplicationPath+"/tmp/Result.pdf");
 					if (PXCp_Error.IS_DS_SUCCESSFUL(status))
-						status = XCPro_Defs.PXCp_WriteDocumentW(m_PDF, strWorkDir, XCPro_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0);
+						status = XCPro_Defs.PXCp_WriteDocumentW(m_PDF, strResult, XCPro_Defs.PXCp_CreationDisposition.PXCp_CreationDisposition_Overwrite, 0);
 
 					XCPro_Defs.PXCp_Delete(m_PDF);
 					m_PDF = 0;
@@ -342,14 +341,14 @@ namespace XCProDemo_aspnet
 
 		private void btnWaterImageAdd_Click(object sender, System.EventArgs e)
 		{
-			string str = common.DownloadFileToDir(this, inpWaterImage.ID, inpWaterImage.PostedFile, lblStatus, "", false);
+			string strFileName = common.DownloadFileToDir(this, inpWaterImage.ID, inpWaterImage.PostedFile, lblStatus, "", false);
 
-			if (str != null)
+			if (strFileName != null)
 			{
 				if (inpWaterImage.PostedFile.ContentLength > 0)
 				{
 					txtWaterImageFile.Text = inpWaterImage.PostedFile.FileName;
-					m_FileName = str;
+					m_FileName = strFileName;
 					txtImagePagesCount.Text = txtPagesCnt.Text;
 					txtImagePageNumber.Text = "1";
 					txtImageWidth.Text = "400";
