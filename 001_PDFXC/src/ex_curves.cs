@@ -125,10 +125,10 @@ namespace PDFXC
 
 		}
 
-		// Lissajou's figure
+		// Lissajous figure
 		static private void Ex_Curve4(int pdf, int page)
 		{
-			//  Lissajou's figure
+			//  Lissajous figure
 
 			double cx = Common.I2L(6.2);
 			double cy = Common.PH - Common.I2L(6.0);
