@@ -76,7 +76,7 @@ Public Class WIA_Def
 
     ' Set color mode: 
     '   - Black/white
-    '   - Greydscale
+    '   - Greyscale
     '   - Color
     Declare Function SXC_WIASetColorMode Lib "xcscan40" _
         (ByVal wiaObject As Integer, ByVal mode As Integer) As Integer
