@@ -14,6 +14,7 @@ Partial Class frmChild
 
 		If m_BitmapData <> IntPtr.Zero Then
 			Marshal.FreeHGlobal(m_BitmapData)
+			m_BitmapData = IntPtr.Zero
 		End If
 	End Sub
 

@@ -42,6 +42,19 @@ Public Class ScanerTests
     End Sub
 
     <Fact>
+    Public Sub ExitAfterAScanEndsCleanly()
+        Dim main As New frmMain()
+        main.Show()
+        Menu(main, "mnuWia_CreateObj")
+        MenuAnswering(main, "mnuWia_SelDevbyID", Sub(dlg) Ui.Click(dlg, "btnSel"))
+        Menu(main, "mnuWia_DoTrans")
+        Dim child As Form = main.MdiChildren(0)
+        ' Exit disposes the open forms: the page window is disposed with the main window and again on its own.
+        Menu(main, "mnuFileExit")
+        Assert.True(main.IsDisposed And child.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub WiaTransferNeedsTheObject()
         Using main As New frmMain()
             main.Show()
