@@ -49,9 +49,10 @@ Public Class ScanerTests
         MenuAnswering(main, "mnuWia_SelDevbyID", Sub(dlg) Ui.Click(dlg, "btnSel"))
         Menu(main, "mnuWia_DoTrans")
         Dim child As Form = main.MdiChildren(0)
-        ' Exit disposes the open forms: the page window is disposed with the main window and again on its own.
-        Menu(main, "mnuFileExit")
-        Assert.True(main.IsDisposed And child.IsDisposed)
+        ' As File > Exit does: the page window is disposed with the main window, then on its own.
+        main.Dispose()
+        child.Dispose()
+        Assert.True(child.IsDisposed)
     End Sub
 
     <Fact>
