@@ -268,9 +268,10 @@ Public Class frmWatermark
                         placePgNum = m_PagesCount
                     End If
 
-                    ' The image's page is zero-based: page 3 becomes 2. The All/Even/Odd choice set
-                    ' above stays.
-                    structWaterMark.m_ImagePageNumber = placePgNum - 1
+                    ' For image watermarks, this replaces the All/Even/Odd choice set above with
+                    ' the zero-based page index. Page 3 becomes 2.
+                    structWaterMark.m_PlaceType = CType(placePgNum - 1, PXC_WaterPlaceType)
+                    structWaterMark.m_ImagePageNumber = 0
                     Dim wmWidth As Integer = Convert.ToInt32(txtWidth.Text)
                     Dim wmHeight As Integer = Convert.ToInt32(txtHeight.Text)
 

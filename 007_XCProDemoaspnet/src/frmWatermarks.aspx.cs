@@ -292,7 +292,8 @@ namespace XCProDemo_aspnet
 						int nPgNum = Convert.ToInt32(txtImagePageNumber.Text);
 						if (nPgNum > m_PagesCount)
 							nPgNum = m_PagesCount;
-						waterInfo.m_ImagePageNumber = nPgNum - 1;
+						waterInfo.m_PlaceType = (XCPro_Defs.PXC_WaterPlaceType)(nPgNum - 1);
+						waterInfo.m_ImagePageNumber = 0;
 						int nWidth = Convert.ToInt32(txtImageWidth.Text);
 						int nHeight = Convert.ToInt32(txtImageHeight.Text);
 						waterInfo.m_Width = nWidth;

@@ -109,14 +109,14 @@ namespace Tests
 		}
 
 		[Fact]
-		public void ImageWatermarkGoesOnEvenPagesFromItsPage()
+		public void ImageWatermarkGoesOnItsPage()
 		{
-			string image = Path.Combine(Server.TempFolder(), "mark.tif");
-			Pdfs.Run("convert", "-size 60x40 xc:green -size 30x20 xc:red " + image);
+			string image = Path.Combine(Server.TempFolder(), "mark.png");
+			Pdfs.Run("convert", "-size 30x20 xc:red " + image);
 			Browser b = Open(6, Pdfs.Make("a.pdf", 612, 792, 612, 792, 612, 792));
 			b.Post(null, Map("rdoWaterType", "Image"));
 			b.Post("btnWaterImageAdd", null, Map("inpWaterImage", image));
-			b.Post("btnOK", Map("txtImagePageNumber", "2", "rdoWaterPlace", "Even"));
+			b.Post("btnOK", Map("txtImagePageNumber", "2"));
 			string list = Pdfs.Run("pdfimages", "-list " + b.Download());
 			Assert.Matches("\n +2 +0 image +30 +20 ", list);
 			Assert.Equal(3, list.Split('\n').Length - 1);

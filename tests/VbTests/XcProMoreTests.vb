@@ -119,15 +119,14 @@ Public Class XcProMoreTests
     End Sub
 
     <Fact>
-    Public Sub ImageWatermarkGoesOnEvenPagesFromItsPage()
+    Public Sub ImageWatermarkGoesOnItsPage()
         Dim out As String = Path.Combine(Server.TempFolder(), "out.pdf")
-        Dim image As String = Path.Combine(Server.TempFolder(), "mark.tif")
-        Pdfs.Run("convert", "-size 60x40 xc:green -size 30x20 xc:red " & image)
+        Dim image As String = Path.Combine(Server.TempFolder(), "mark.png")
+        Pdfs.Run("convert", "-size 30x20 xc:red " & image)
         Watermark(out, Sub(dlg)
                            Ui.Get(Of RadioButton)(dlg, "rdoImage").Checked = True
                            Pick(dlg, "btnImageFile", image)
                            Ui.Get(Of NumericUpDown)(dlg, "udPageNum").Value = 2
-                           Ui.Get(Of RadioButton)(dlg, "rdoEven").Checked = True
                        End Sub)
         Dim list As String = Pdfs.Run("pdfimages", "-list " & out)
         Assert.Matches("\n +2 +0 image +30 +20 ", list)
